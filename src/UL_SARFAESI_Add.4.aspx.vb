@@ -1,0 +1,467 @@
+Imports System.Xml
+Imports System.Web.UI
+Imports System.Web.UI.WebControls
+Imports System.ComponentModel
+Imports System.Web.Security
+Imports System.Data.SqlClient
+Imports System.Web
+Imports System.Web.Services
+Imports System.Web.Services.Protocols
+Imports WELNONOFRW
+Imports WELNONOFRW.FRW
+Imports WELNONOFRW.FRW.TTErrorHandler
+Imports WELNONO.SAM
+Imports WELNONOFRW.FRW.TTApplication
+
+Partial Public Class UL_SARFAESI_Add
+    Inherits System.Web.UI.Page
+#Region "Page Load:"
+    Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        Try
+
+            Dim strscript As String
+            ' Session.Timeout is in minutes and setTimeout wants milliseconds, so a 20-minute
+            ' timeout fires the client handler after 20 * 60 * 1000 = 1,200,000 ms.
+            strscript = "<script language=javascript> window.setTimeout('FnSessionEnded()'," & Session.Timeout * 60 * 1000 & ")</script>"
+            RegisterStartupScript("SessionExp", strscript)
+            ' VB compares Nothing equal to an empty string, so a missing user id also sends the
+            ' browser to the login page, and nothing else on the page runs.
+            If Session("evUsrId") = "" Then
+                Dim strScrpt As String
+                strScrpt = "<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')</SCRIPT>"
+                RegisterStartupScript("Login", strScrpt)
+                Exit Sub
+            End If
+            ' IsChildPage is kept in ViewState across postbacks, so it is read back here rather
+            ' than worked out again.
+            If IsPostBack = False Then
+                FnVerifyChildPage()
+                FnInitScrSessions()
+            Else
+                IsChildPage = ViewState("IsChildPage")
+            End If
+            Session("UNQID") = Session.SessionID
+            ' Element 0 is "-1" when the menu is allowed for this user, branch and job role; any
+            ' other value carries the message text in element 1.
+            Dim MnuValid() As String = objSecurity.FuncisMnuValid(Session("UNQID"), Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, Session("evBrId"), Session("evJobRole"), StrErrMsg)
+            If Not MnuValid(0) = "-1" Then
+                ' The first refusal shows the message and sets the flag. A later pass with the
+                ' flag already set goes up to the parent instead of showing the message again.
+                If ViewState("IsFromPostBack") = "True" Then ProcBtnUp() : Exit Sub
+                ViewState("IsFromPostBack") = "True"
+                StrRtnErrMsg = MnuValid(1)
+                FnShowMsgPage("PB", False)
+                Exit Sub
+            End If
+
+            ' The screen type is handed over once through the session and cleared at once, so it
+            ' does not carry over to the next page that reads it.
+            If Session("evScrType") <> Nothing And Not Trim(Session("evScrType")) = "" Then
+                ViewState("ScrType") = Trim(Session("evScrType"))
+                Session("evScrType") = ""
+                HdnScrType.Value = Trim(ViewState("ScrType"))
+            End If
+
+            GetEntColFrmStorage()
+            ProcRefreshSessions()
+            If IsPostBack = False Then
+                If IsChildPage = False Then
+                    BtnParent.Visible = False
+                End If
+                BtnClose.Visible = False
+                ' A tag starting with "V" means an existing record is opened for viewing, so its
+                ' fields come from the session instead of a fresh dataset.
+                If Not Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
+                    FnInitDataset()
+                    procInitEntVar()
+                Else
+                    GetDsfldsFrmSession()
+                End If
+
+                ProcAsgnEntValues()
+                ' The caption XML and dataset schema are built only on the first load and kept in
+                ' ViewState; postbacks restore them from there.
+                StrXmlCaption = FnXMLforCaption()
+                Dim doc As New XmlDocument
+                doc.LoadXml(StrXmlCaption)
+                ProcAsgnValToCaptn(doc)
+                StrXmlCaption = doc.InnerXml
+                objOMan.ScrXmlCaption = StrXmlCaption
+                ViewState("StrXmlCaption") = StrXmlCaption
+                StrDetXmlSchema = dsFlds.GetXmlSchema()
+                objOMan.ScrXmlSchema = StrDetXmlSchema
+                ViewState("StrDetXmlSchema") = StrDetXmlSchema
+                objAudTrl.FnCallFrmUIInsertAudit(Session("UNQID"), "Screen", Session("evUsrId"), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Format(Now.Date, Global_asax.DateFormat), "PageLoad")
+
+                Format(TTDDate.Text, Global_asax.DateFormat)
+                Format(TTDDoRelease.Text, Global_asax.DateFormat)
+                FnFillcombo(CBODocument, "Document")
+                Format(TTDDocDate.Text, Global_asax.DateFormat)
+                Format(TTDMorDate.Text, Global_asax.DateFormat)
+                FnFillcombo(CBOImmovable, "Immovable")
+                Format(TTDDoPermission.Text, Global_asax.DateFormat)
+                Format(TTDDemandDt.Text, Global_asax.DateFormat)
+                Format(TTDAmountAsonDt.Text, Global_asax.DateFormat)
+                Format(TTDPossessionDt.Text, Global_asax.DateFormat)
+                Format(TTDPublicDt.Text, Global_asax.DateFormat)
+                Format(TTDSaleNtcDt.Text, Global_asax.DateFormat)
+                Format(TTDInspectionDt.Text, Global_asax.DateFormat)
+                Format(TTDDtofSale.Text, Global_asax.DateFormat)
+                Format(TTDSLCertfiDt.Text, Global_asax.DateFormat)
+                FnFillcombo(CBOWrittenoff, "BRSCODE")
+                Format(TTDDOWritten.Text, Global_asax.DateFormat)
+                FnFillcombo(CBOLegalcases, "Legalcases")
+                FnFillcombo(CBOPendingSarfaesi, "BRSCODE")
+                FnFillcombo(CBOClosureLoan, "BRSCODE")
+                FnFillcombo(CBOWithdrawal, "BRSCODE")
+                If Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then ProcViewPgOpenAction()
+                ' BtnTriggered is set just before leaving a child page. It is removed before
+                ' acting on it so a later reload does not replay the same action.
+                If Not Session("BtnTriggered") Is Nothing Then
+                    If Session("BtnTriggered") = "btnGetIt" Then
+                        Session.Remove("BtnTriggered")
+                        FnGetItAction()
+                    ElseIf Session("BtnTriggered") = "BtnParent" Or Session("BtnTriggered") = "BtnUp" Then
+                        Session.Remove("BtnTriggered")
+                        Session.Remove("PrntIDs")
+                        Dim PrntScrAct As String
+                        ' This page's prefix, taken from the hidden query value, keys the parent's
+                        ' last toolbar action. When it is empty, loading stops here and the
+                        ' storage steps at the end of the method are skipped.
+                        PrntScrAct = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
+                        If PrntScrAct = "" Then Exit Sub
+                        FnChangeColValues("evOprtnTag", PrntScrAct, False)
+                        GetEntColFrmStorage()
+                        GetDsfldsFrmSession()
+                        ' The parent's dataset is copied to a plain key first, because the task
+                        ' and toolbar steps below run in between. It is reloaded from that copy
+                        ' afterwards and the plain key is then removed.
+                        Session("Dsflds") = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "Dsflds")
+                        FnExecuteTask(False)
+                        FnRetriveFromDs()
+                        ToolTxt.Value = Session(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "PrntTlBarAXN")
+                        FnToolbarActions(ToolTxt.Value, True)
+                        dsFlds = Session("Dsflds")
+                        Session.Remove("Dsflds")
+                        FnRetriveFromDs()
+                    End If
+                End If
+                If Not Left(FnRtnColValue("evOprtnTag"), 1) = "V" Then
+                    If IsChildPage = True Then
+                        BtnParent.Visible = True : FnInitDataset() : FnRetSessionVar()
+                    Else
+                        ' A top-level page with no toolbar action, or with "Z", starts in the
+                        ' cancelled (idle) state.
+                        BtnClose.Visible = True : If ToolTxt.Value = "Z" Or ToolTxt.Value = "" Then ProcCancelAction()
+                    End If
+                    Dim blnIsError
+                    blnIsError = FnPageInitFuncs()
+                    ' "-1" means the init functions passed. Any other value shows the message, and
+                    ' the IsFromPostBack flag makes its acknowledgement go up a level.
+                    If Not blnIsError = "-1" Then ViewState("IsFromPostBack") = "True" : FnShowMsgPage(Left(FnRtnColValue("evOprtnTag"), 1), False) : Exit Sub
+                    FnRetriveFromDs()
+                    ' The current toolbar action is put in front, so "A" with an old value "M"
+                    ' becomes "A#M".
+                    HdnDynTlBrChange.Value = ToolTxt.Value & "#" & HdnDynTlBrChange.Value
+                    ViewState("DefaultOMTask") = ViewState("OMTaskGroup")
+                End If
+
+            Else
+                StrDetXmlSchema = ViewState("StrDetXmlSchema")
+                StrXmlCaption = ViewState("StrXmlCaption")
+                objOMan.ScrXmlCaption = StrXmlCaption
+                objOMan.ScrXmlSchema = StrDetXmlSchema
+                GetEntColFrmStorage()
+                GetDsfldsFrmSession()
+            End If
+            ' Entity values and the dataset are written back on every path that reaches this
+            ' point. The early exits above leave the stored copies unchanged.
+            AsgnEntColintoStorage()
+            AsgnDsfldsintoSession()
+        Catch ex As Exception
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+#End Region
+
+#Region "Page Pre Render Actions:"
+    Private Sub Page_PreRender(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.PreRender
+        Try
+            Dim strSrpt As String
+            Dim strPrevModAction As String
+            strPrevModAction = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+            If IsPostBack = False Then
+                ' The parent hand-off keys are used only on the first load and are cleared here,
+                ' after Page_Load has read them.
+                If Not Session(strPrevModAction & "PrntTlBarAXN") Is Nothing Then Session.Remove(strPrevModAction & "PrntTlBarAXN")
+                If Not Session(strPrevModAction & "CALLED") Is Nothing Then Session.Remove(strPrevModAction & "CALLED")
+            End If
+            ' When a handler already registered the task script, running the task again would emit
+            ' it twice.
+            If Not IsStartupScriptRegistered("ExecuteTask") Then
+                FnExecuteTask(True)
+            End If
+            If ViewState("OMTaskGroup") <> Nothing Then
+                ProcRegStartOMTask(ViewState("OMTaskGroup"), False)
+            End If
+            strSrpt = "<script language=JavaScript>"
+            strSrpt = strSrpt & "fnOnProcessEnd();<"
+            strSrpt = strSrpt & "/script>"
+            RegisterStartupScript("OnProcessEnd", strSrpt)
+        Catch ex As Exception
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+#End Region
+
+#Region "Page Tool Bar Action:"
+
+    Private Sub btnToolHidden_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnToolHidden.ServerClick
+        Try
+            FnToolbarActions(ToolTxt.Value.Trim, False)
+        Catch ex As Exception
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+#End Region
+
+#Region "Page Button Action:"
+#Region "To Fire Rules based on the actions defined in OMTaskGroup HTML Attribute:"
+    Private Sub btnHidden_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHidden.ServerClick
+        Try
+            btnHidden.Attributes.Add("OnServerClick", "fnOnProcessStart();")
+            Dim RetVal As Object = FnUIEventRtnFuncs("btnHidden", "ServerClick")
+            ' "-1" means the rules passed. On any other result, the "True#btnHidden" marker tells
+            ' the message handler that the message came from this event and where focus goes
+            ' afterwards.
+            If Not RetVal = "-1" Then
+                ViewState("IsFromEvent") = "True#btnHidden"
+                FnShowMsgPage(ToolTxt.Value.Trim, False)
+                FnGetOMTaskGroup(dsFlds)
+                Exit Sub
+            End If
+            FnRetriveFromDs()
+            FnAssgnSessValFrmOM()
+            ' The special value is registered as it stands, so it must already be a complete
+            ' script block.
+            If Not FnRtnColValue("evOMSplValue") = "" Then
+                Dim strscript As String
+                strscript = FnRtnColValue("evOMSplValue")
+                RegisterStartupScript("btnHidden", strscript)
+            End If
+        Catch ex As Exception
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+#End Region
+#Region "To renavigate page again based on Tool Bar click and Post Backs etc:"
+    Private Sub btnGHUHidden_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGHUHidden.ServerClick
+        Try
+            ' "1" resets both the current and the previous toolbar action to "Z" before the page
+            ' returns to its earlier action.
+            If HdnErrMsgvalue.Value = "1" Then
+                ToolTxt.Value = "Z"
+                PrevToolTxt.Value = "Z"
+                FnChangeToPreTBAction()
+            Else
+                FnGHUToolBarAction(ToolTxt.Value.Trim, False)
+            End If
+        Catch ex As Exception
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+#End Region
+#Region "To fire the Event when Parent Button is Clicked:"
+    Private Sub BtnParent_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnParent.ServerClick
+        Try
+            ProcBtnUp()
+            ' The flag is set after ProcBtnUp. The parent page picks it up on its next first load.
+            Session("BtnTriggered") = "BtnParent"
+        Catch ex As Exception
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+#End Region
+#Region "To fire the Event when Close Button is Clicked:"
+    Private Sub BtnClose_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnClose.ServerClick
+        Try
+            ProcBtnClose()
+        Catch ex As Exception
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+#End Region
+#Region "To fire the Event when btnGetIt Button is Clicked:"
+    Private Sub btnGetIt_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnGetIt.ServerClick
+        Try
+            FnGetIt()
+        Catch ex As Exception
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+#End Region
+#End Region
+
+#Region "Code for Posting Error Message to Page using Hidden Button"
+    Private Sub btnHdnErrMsg_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnHdnErrMsg.ServerClick
+        Try
+            Dim blnCancelErrMsg As Boolean = False
+            Dim ErrMsgVal As String = HdnErrMsgvalue.Value
+            ' A "Y" answer to a business-rule exception allows the override and repeats the action
+            ' that was pending before the message.
+            If ErrMsgVal = "Y" And FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("BRExceptions")) = True Then
+                blnAllowOverride = True
+                FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
+                FnToolbarActions(ToolTxt.Value.Trim, True)
+                HdnErrMsgvalue.Value = ""
+                Exit Sub
+            End If
+            ' This message came from a load-time refusal. The acknowledgement goes up a level and
+            ' drops this page's stored entity values and dataset, so they are not reused.
+            If ViewState("IsFromPostBack") = "True" Then
+                ProcBtnUp()
+                If IsChildPage = True Then Session("BtnTriggered") = "BtnUp"
+                ViewState("IsFromPostBack") = "False"
+                Dim strForegr As String
+                strForegr = FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)
+                Session(strForegr & "EntColl") = Nothing
+                Session(strForegr & "Dsflds") = Nothing
+                Exit Sub
+            End If
+
+            If Not IsNothing(ViewState("IsFromEvent")) Then
+                ' A marker such as "True#btnHidden" splits into the flag "True" and the control
+                ' that gets focus again.
+                Dim RetVals() As String = ViewState("IsFromEvent").Split("#")
+                Select Case RetVals.Length
+                    Case 0
+                        ViewState("IsFromEvent") = "False"
+                    Case 1
+                        ViewState("IsFromEvent") = RetVals(0)
+                    Case 2
+                        ViewState("IsFromEvent") = RetVals(0)
+                        SetFocus(RetVals(1))
+                End Select
+            End If
+
+            ' Messages raised by an event only clear the flag. Toolbar state is restored only for
+            ' the other messages.
+            If Not ViewState("IsFromEvent") = "True" Then
+                If ToolTxt.Value = "C" Then
+                    If FnIsMsgTypeExist(UCase(ViewState("StrRtnErrMsg")), UCase("Process")) = True Then
+                        ' On a "C" action with a process message, "N" cancels. Any other answer on
+                        ' a page with child pages keeps the current tag and makes "M" the action
+                        ' to return to.
+                        If ErrMsgVal = "N" Then
+                            blnCancelErrMsg = True
+                        Else
+                            If blnHasChildPage = True Then
+                                ViewState("OprtnTagTemp") = FnRtnColValue("evOprtnTag")
+                                ViewState("PreTBAction") = "M"
+                            End If
+                        End If
+                    End If
+                End If
+
+                FnRetriveFromDs()
+                If blnCancelErrMsg = True Then
+                    ViewState("PreTBAction") = "Z"
+                    ProcCancelAction()
+                Else
+                    ' Leaving a view screen that came from a view action resets it to the idle "Z"
+                    ' state.
+                    If StrScrType = "V" And ViewState("PreTBAction") = "V" Then
+                        ViewState("PreTBAction") = "Z"
+                        FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
+                        FnToolbarActions(ViewState("PreTBAction"), True)
+                    End If
+                End If
+                ' Whatever branch ran above, the operation tag and toolbar are set to the action
+                ' that was pending before the message.
+                FnChangeColValues("evOprtnTag", ViewState("PreTBAction"), False)
+                ToolTxt.Value = ViewState("PreTBAction")
+                FnRecModifyStatus(True)
+                FnChangeToPreTBAction()
+            Else
+                ViewState("IsFromEvent") = "False"
+            End If
+
+        Catch ex As Exception
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+#End Region
+
+#Region "Page UnLoad:"
+    Private Sub Page_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Unload
+        Try
+
+            ActionTag = Nothing
+            objErr = Nothing
+            objTdll = Nothing
+            objUIFunctions = Nothing
+            StrSeperator = Nothing
+            strlang = Nothing
+            dsXML = Nothing
+            StrErrMsg = Nothing
+            blnAllowOverride = Nothing
+            StrRtnErrMsg = Nothing
+            StrXmlCaption = Nothing
+            StrDetXmlSchema = Nothing
+            dsFlds = Nothing
+            objAudTrl = Nothing
+            objSecurity = Nothing
+            ObjWELNONO = Nothing
+            objXmlMsg = Nothing
+            ObjOmMgr = Nothing
+            ColnEntVar = Nothing
+            objOMan = Nothing
+            IsChildPage = Nothing
+            blnHasChildPage = Nothing
+            StrOpenPageName = Nothing
+            StrAddPageName = Nothing
+
+        Catch ex As Exception
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+#End Region
+
+    Private Sub ADDBoBusAdd_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ADDBoBusAdd.ServerClick
+        Try
+            HDNHdnBusAdd.Value = FnChangeAttrib(HDNHdnBusAdd.Value)
+            ' View ("V"), "U" and "H" actions open the address dialog read-only.
+            If ToolTxt.Value = "V" Or ToolTxt.Value = "U" Or ToolTxt.Value = "H" Then HDNHdnBusAddRead.Value = "Y"
+            Dim strScript As String
+            ' The dialog's returned str replaces the hidden address value, and focus goes back to
+            ' the address button.
+            strScript = "<script language='javascript'>var objAdd=new Object(); var argobject=new Object();argobject.strtag=document.getElementById('HDNHdnBusAddRead').value; argobject.str=document.getElementById('HDNHdnBusAdd').value; objAdd=window.showModalDialog('/Includes/UL_Address.aspx',argobject, 'dialogHeight: 270px; dialogWidth: 600px;edge: Sunken;directories=no;center: Yes;help: no;scrollbars=no; resizable: No; status: no;toolbar=no;menubar=no;location=no; modal=yes;titlebar=no;');document.getElementById('HDNHdnBusAdd').value=objAdd.str;document.getElementById('ADDBoBusAdd').focus();</script>"
+            RegisterStartupScript("Address", strScript)
+        Catch ex As Exception
+            ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
+End Class
