@@ -27,7 +27,7 @@ Partial Public Class UL_LoanAppMaster_View
 
             ' The stamp is the date in DateFormat, two spaces, then the time of day, such as
             ' "14:05:09.1234567".
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
             ' The reply array needs at least two items: item 0 is returned to the caller and item
             ' 1 is the XML loaded back into the fields.
             strsearch = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
@@ -45,7 +45,7 @@ Partial Public Class UL_LoanAppMaster_View
 
         Try
             FnAssignToDataset()
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
             strsearch = objOMan.FnCallFrmUIEvent(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), CtlName, EventName, blnAllowOverride)
             objXmlMsg.FuncGetXMLString(strsearch(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
             FnUIEventRtnFuncs = strsearch(0)
@@ -61,7 +61,7 @@ Partial Public Class UL_LoanAppMaster_View
         Try
             ' Unlike the event and print paths, this sends the dataset as it stands, without
             ' calling FnAssignToDataset first.
-            FnChangeColValues("evDateTime", Format(Now.Date, DateFormat) & "  " & Now.TimeOfDay.ToString, False)
+            FnChangeColValues("evDateTime", Format(Now.Date, Global_asax.DateFormat) & "  " & Now.TimeOfDay.ToString, False)
             strsearch = objOMan.FnInitPage(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
 
             objXmlMsg.FuncGetXMLString(strsearch(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)

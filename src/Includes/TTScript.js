@@ -1,0 +1,205 @@
+/* Shared client script for the WELNONO screens (plain ES5, no libraries).
+   Loaded in <head>, so everything below exists before the server's startup
+   scripts run at the end of the form. */
+
+function fnEl(id) { return document.getElementById(id); }
+function fnVal(id) { var e = fnEl(id); return e ? e.value : ''; }
+function fnSetVal(id, v) { var e = fnEl(id); if (e) { e.value = v; } }
+
+/* ---- toolbar -------------------------------------------------------- */
+
+var objTB = {
+    // letter, caption
+    buttons: [['N', 'Add'], ['M', 'Modify'], ['D', 'Delete'], ['V', 'View'],
+              ['F', 'Draft'], ['G', 'Get draft'], ['C', 'Confirm'], ['A', 'Approve'],
+              ['R', 'Reject'], ['U', 'Unauthorised'], ['H', 'History'], ['P', 'Print'],
+              ['E', 'Execute'], ['L', 'Clear'], ['Z', 'Cancel']],
+    // current mode (ToolTxt) -> letters that are enabled; other modes use 'Z'
+    modes: { 'Z': 'NMDVGUHPE', 'N': 'FCLZ', 'M': 'FCLZ', 'G': 'FCLZ', 'F': 'FCLZ',
+             'U': 'ARZ', 'H': 'Z', 'V': 'Z', 'D': 'CZ' },
+
+    Build: function (scrType) {
+        var bar = fnEl('divToolbar'), i, b;
+        if (!bar) { return; }
+        bar.innerHTML = '';
+        for (i = 0; i < this.buttons.length; i++) {
+            b = document.createElement('input');
+            b.type = 'button';
+            b.id = 'tb' + this.buttons[i][0];
+            b.value = this.buttons[i][1];
+            b.className = 'tbbtn';
+            b.onclick = objTB.fnClickHandler(this.buttons[i][0]);
+            bar.appendChild(b);
+        }
+    },
+
+    fnChangeTBBtn: function (scrType) {
+        var mode = fnVal('ToolTxt'), allowed, i, b;
+        allowed = this.modes.hasOwnProperty(mode) ? this.modes[mode] : this.modes['Z'];
+        for (i = 0; i < this.buttons.length; i++) {
+            b = fnEl('tb' + this.buttons[i][0]);
+            if (b) { b.disabled = allowed.indexOf(this.buttons[i][0]) < 0; }
+        }
+    },
+
+    fnClickHandler: function (letter) {
+        return function () {
+            fnSetVal('PrevToolTxt', fnVal('ToolTxt'));
+            fnSetVal('ToolTxt', letter);
+            fnOnProcessStart();
+            fnEl('btnToolHidden').click();
+        };
+    }
+};
+
+function FnAfterTBaction(scrType) {
+    objTB.Build(scrType);
+    objTB.fnChangeTBBtn(scrType);
+}
+
+/* ---- message box ---------------------------------------------------- */
+
+// Text lines of the ERRMSG xml: MSGVALUE, or else every other child except MSGBOXSET.
+function fnMsgLines(xml) {
+    var doc = null, root, node, lines = [], name;
+    try { doc = new DOMParser().parseFromString(xml, 'text/xml'); } catch (e) { doc = null; }
+    if (!doc || !doc.documentElement || doc.getElementsByTagName('parsererror').length > 0) {
+        return xml ? [String(xml)] : [];
+    }
+    root = doc.getElementsByTagName('ERRMSG')[0] || doc.documentElement;
+    for (node = root.firstChild; node; node = node.nextSibling) {
+        if (node.nodeType === 1 && node.nodeName.toUpperCase() === 'MSGVALUE') {
+            fnTextLines(node, lines);
+        }
+    }
+    if (lines.length > 0) { return lines; }
+    for (node = root.firstChild; node; node = node.nextSibling) {
+        name = node.nodeName.toUpperCase();
+        if (node.nodeType === 1 && name !== 'MSGVALUE' && name !== 'MSGBOXSET') {
+            fnTextLines(node, lines);
+        }
+    }
+    return lines;
+}
+
+// Adds each non-blank text node under node as one line.
+function fnTextLines(node, lines) {
+    var n, t;
+    for (n = node.firstChild; n; n = n.nextSibling) {
+        if (n.nodeType === 3 || n.nodeType === 4) {
+            t = n.nodeValue.replace(/^\s+|\s+$/g, '');
+            if (t) { lines.push(t); }
+        } else if (n.nodeType === 1) {
+            fnTextLines(n, lines);
+        }
+    }
+}
+
+function FnDispMsg(xml, a2, a3, btnType, title, a6, defFocus, defEvent, extraText) {
+    var box = fnEl('divMsgBox'), lines = fnMsgLines(xml), panel, div, btns, choices, i, b, focusBtn = null;
+    if (extraText) { lines.push(extraText); }
+    if (!box) { alert(lines.join('\n')); fnMsgAnswer(''); return; }
+
+    choices = String(btnType).toLowerCase() === 'yesno'
+        ? [['yes', 'Yes', 'Y'], ['no', 'No', 'N']]
+        : [['ok', 'OK', '']];
+
+    box.innerHTML = '';
+    panel = document.createElement('div');
+    panel.className = 'msgpanel';
+    div = document.createElement('div');
+    div.className = 'msgtitle';
+    div.appendChild(document.createTextNode(title || 'Message'));
+    panel.appendChild(div);
+    div = document.createElement('div');
+    div.className = 'msgtext';
+    div.appendChild(document.createTextNode(lines.join('\n')));
+    panel.appendChild(div);
+    btns = document.createElement('div');
+    btns.className = 'msgbtns';
+    for (i = 0; i < choices.length; i++) {
+        b = document.createElement('input');
+        b.type = 'button';
+        b.value = choices[i][1];
+        b.onclick = fnMsgHandler(choices[i][2]);
+        btns.appendChild(b);
+        if (!focusBtn || choices[i][0] === String(defFocus).toLowerCase()) { focusBtn = b; }
+    }
+    panel.appendChild(btns);
+    box.appendChild(panel);
+    box.style.display = 'block';
+    focusBtn.focus();
+}
+
+function fnMsgHandler(answer) {
+    return function () { fnMsgAnswer(answer); };
+}
+
+// Posts the answer back: 'Y' / 'N' for yes/no, '' for OK.
+function fnMsgAnswer(answer) {
+    var box = fnEl('divMsgBox'), btn = fnEl('btnHdnErrMsg');
+    if (box) { box.style.display = 'none'; box.innerHTML = ''; }
+    fnSetVal('HdnErrMsgvalue', answer);
+    if (btn) {
+        fnOnProcessStart();
+        btn.click();
+    }
+}
+
+/* ---- navigation ----------------------------------------------------- */
+
+function FnLinkUp(url) {
+    top.location.href = url;
+}
+
+function FnSessionEnded() {
+    alert('Your session has ended. Please sign in again.');
+    FnLinkUp('/UI_login.aspx');
+}
+
+function FnOpenWindow(url, name, features) {
+    return window.open(url, name, features);
+}
+
+/* ---- processing indicator ------------------------------------------- */
+
+function fnOnProcessStart() {
+    var e = fnEl('sbProcess');
+    if (e) { e.innerHTML = 'Processing&hellip;'; }
+}
+
+function fnOnProcessEnd() {
+    var e = fnEl('sbProcess');
+    if (e) { e.innerHTML = ''; }
+}
+
+/* ---- server-driven control state ------------------------------------ */
+
+// Flags are 'y', 'n' or '' (leave unchanged). A date control's input is <id>_TEXT.
+function FnTaskGroupsProp(ctlId, enable, visible, readonly, rowhide, clearctl) {
+    var el = fnEl(ctlId), input = fnEl(ctlId + '_TEXT') || el, tr;
+    if (!el) { el = input; }
+    if (!el) { return; }
+    if (enable === 'y' || enable === 'n') { input.disabled = (enable === 'n'); }
+    if (visible === 'y' || visible === 'n') { el.style.display = (visible === 'n') ? 'none' : ''; }
+    if (readonly === 'y' || readonly === 'n') { input.readOnly = (readonly === 'y'); }
+    if (rowhide === 'y' || rowhide === 'n') {
+        for (tr = el.parentNode; tr && tr.nodeName !== 'TR'; tr = tr.parentNode) { }
+        if (tr) { tr.style.display = (rowhide === 'y') ? 'none' : ''; }
+    }
+    if (clearctl === 'y' && 'value' in input) { input.value = ''; }
+}
+
+// No client task table exists yet.
+function FnExecuteTasks(name) {
+}
+
+/* ---- first draw ----------------------------------------------------- */
+
+window.addEventListener('load', function () {
+    var bar = fnEl('divToolbar');
+    if (fnEl('ToolTxt') && bar && bar.getElementsByTagName('input').length === 0) {
+        objTB.Build(fnVal('HdnScrType'));
+        objTB.fnChangeTBBtn(fnVal('HdnScrType'));
+    }
+});

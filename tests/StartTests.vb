@@ -1,0 +1,51 @@
+Option Strict Off
+Imports Xunit
+
+' Issue 2: sign-in, the home menu, and the loan application master saving its first record.
+Public Class StartTests
+    Private Shared ReadOnly Key As String = "S" & (DateTime.Now.Ticks Mod 10000000000L)
+
+    <Fact>
+    Public Sub SignIn_OpensHomeMenuWithRegisterAndPageWithCaptionsAndStatusBar()
+        Dim Reg As New Register("maker1", "maker1", "UL_LoanAppMaster_Add.aspx")
+        Assert.Contains("MID=M_LAM&SCR=LAM", Reg.Path)
+        Assert.Contains(">Serial No<", Reg.Html)
+        Assert.Contains("Main Branch", Reg.Html)
+        Assert.Contains("MAKER1[MAKER]", Reg.Html)
+        Assert.Contains("14/12/2026", Reg.Html)
+    End Sub
+
+    <Fact>
+    Public Sub SignIn_WrongPasswordOrEmptyUserIsRefused()
+        Dim Web As New Browser()
+        Dim Html As String = Web.GetPage("UI_login.aspx")
+        Dim Wrong As String = Web.PostBack(Html, "UI_login.aspx", New Dictionary(Of String, String) From {{"TXTUsrId", "maker1"}, {"TXTPassword", "nope"}, {"BtnLogin", "Sign in"}})
+        Assert.Contains("The user id or password is wrong.", Wrong)
+        Dim Empty As String = Web.PostBack(Html, "UI_login.aspx", New Dictionary(Of String, String) From {{"TXTUsrId", " "}, {"TXTPassword", "maker1"}, {"BtnLogin", "Sign in"}})
+        Assert.Contains("Enter your user id.", Empty)
+        Assert.Contains("FnLinkUp('/UI_login.aspx')", Web.GetPage("UL_LoanAppMaster_Add.aspx?ACR=M&MID=M_LAM&SCR=LAM&MPT=x"))
+    End Sub
+
+    <Fact>
+    Public Sub NewConfirm_StoresUnauthorisedRecordAndAuditsEachAction()
+        Dim Reg As New Register("maker1", "maker1", "UL_LoanAppMaster_Add.aspx")
+        Reg.Tool("N")
+        Reg.Tool("C", New Dictionary(Of String, String) From {{"TXTSI_No", Key}, {"TXTCustomer_ID", "C77"}, {"TTNAMOUNT_Applied", "125000.5"}, {"TTDDate_Of_Receipt", "01/12/2026"}, {"MULRemarks", "first <line>" & vbCrLf & "second"}})
+        Assert.Contains("Record " & Key & " is saved and waits for authorisation.", Reg.Message())
+        Assert.Equal("U", Scalar("SELECT RecStatus FROM CRT_tLoanAPPMaster WHERE SI_No = @p0", Key))
+        Assert.Equal(125000.5, Scalar("SELECT AMOUNT_Applied FROM CRT_tLoanAPPMaster WHERE SI_No = @p0", Key))
+        Assert.Equal("01/12/2026", Scalar("SELECT Date_Of_Receipt FROM CRT_tLoanAPPMaster WHERE SI_No = @p0", Key))
+        Assert.Equal(3L, Scalar("SELECT COUNT(DISTINCT Action) FROM FRW_tAuditTrail WHERE UsrId = 'MAKER1' AND MnuId = 'M_LAM' AND Action IN ('PageLoad', 'Add', 'Confirm') AND LoggedAt > now() - interval '5 minutes'"))
+    End Sub
+
+    <Fact>
+    Public Sub Confirm_WithEmptyKeyIsRefusedAndStoresNothing()
+        Dim Reg As New Register("maker1", "maker1", "UL_LoanAppMaster_Add.aspx")
+        Reg.Tool("N")
+        Dim Before As Object = Scalar("SELECT COUNT(*) FROM CRT_tLoanAPPMaster")
+        Reg.Tool("C", New Dictionary(Of String, String) From {{"TXTSI_No", ""}, {"TXTCustomer_ID", "C78"}})
+        Assert.Contains("Enter SI_No.", Reg.Message())
+        Assert.Contains("Validations", Reg.Message())
+        Assert.Equal(Before, Scalar("SELECT COUNT(*) FROM CRT_tLoanAPPMaster"))
+    End Sub
+End Class
