@@ -22,14 +22,17 @@ Namespace OM_INTACCTS
 
         Private StrTable As String
         Private StrKeyCols() As String
+        ''' <summary>The page's DataSet table that holds the record; the register table's name unless a register sets another.</summary>
+        Protected StrDsTable As String
         Private objXmlMsg As New clsXMLMessage
         Private objTdll As New StrManip
-        Private ColnEntVar() As Collection
-        Private dsFlds As DataSet
+        Protected ColnEntVar() As Collection
+        Protected dsFlds As DataSet
         Private StrErrMsg As String
 
         Public Sub New(ByVal Table As String, ByVal ParamArray KeyCols() As String)
             StrTable = Table
+            StrDsTable = Table
             StrKeyCols = KeyCols
         End Sub
 
@@ -44,7 +47,7 @@ Namespace OM_INTACCTS
             End Try
         End Function
 
-        Public Function FnCallFrmUIEvent(ByVal StrXML As String, ByVal CtlName As String, ByVal EventName As String, ByVal blnAllowOverride As Boolean) As String()
+        Public Overridable Function FnCallFrmUIEvent(ByVal StrXML As String, ByVal CtlName As String, ByVal EventName As String, ByVal blnAllowOverride As Boolean) As String()
             Try
                 ProcLoad(StrXML)
                 Return FnReply("-1")
@@ -161,12 +164,12 @@ Namespace OM_INTACCTS
 
 #Region "Message"
 
-        Private Sub ProcLoad(ByVal StrXML As String)
+        Protected Sub ProcLoad(ByVal StrXML As String)
             objXmlMsg.FuncGetXMLString(StrXML, ColnEntVar, dsFlds, StrErrMsg, ScrXmlSchema)
             StrErrMsg = "<ERRMSG></ERRMSG>"
         End Sub
 
-        Private Function FnReply(ByVal StrStatus As String) As String()
+        Protected Function FnReply(ByVal StrStatus As String) As String()
             Return New String() {StrStatus, objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg)}
         End Function
 
@@ -177,7 +180,7 @@ Namespace OM_INTACCTS
             Return FnReply(StrStatus)
         End Function
 
-        Private Function FnEnt(ByVal StrName As String) As String
+        Protected Function FnEnt(ByVal StrName As String) As String
             If Not ColnEntVar Is Nothing Then
                 For Each ColItem As Collection In ColnEntVar
                     If ColItem("NAME") = StrName Then Return ColItem("INNERTEXT") & ""
@@ -202,8 +205,8 @@ Namespace OM_INTACCTS
 
 #Region "Records"
 
-        Private Function FnRow() As DataRow
-            Return dsFlds.Tables(StrTable).Rows(0)
+        Protected Function FnRow() As DataRow
+            Return dsFlds.Tables(StrDsTable).Rows(0)
         End Function
 
         Private Function FnKey() As String
@@ -240,7 +243,7 @@ Namespace OM_INTACCTS
         Private Function FnInsert(ByVal StrStatus As String, ByVal StrOprtn As String) As DataRow
             Dim StrCols As New List(Of String)({"RecStatus", "OprtnTag", "MakerId", "MakerDate"})
             Dim ObjArgs As New List(Of Object)({StrStatus, StrOprtn, FnEnt("evUsrId"), FnEnt("evDateTime")})
-            For Each dtCol As DataColumn In dsFlds.Tables(StrTable).Columns
+            For Each dtCol As DataColumn In dsFlds.Tables(StrDsTable).Columns
                 StrCols.Add(dtCol.ColumnName)
                 ObjArgs.Add(If(Array.IndexOf(StrKeyCols, dtCol.ColumnName) >= 0, Trim(FnRow()(dtCol) & ""), FnRow()(dtCol)))
             Next
@@ -257,7 +260,7 @@ Namespace OM_INTACCTS
 
         ''' <summary>Puts a stored version into the page's record, its status and who changed it last.</summary>
         Private Sub ProcShow(ByVal drRec As DataRow)
-            For Each dtCol As DataColumn In dsFlds.Tables(StrTable).Columns
+            For Each dtCol As DataColumn In dsFlds.Tables(StrDsTable).Columns
                 If drRec.Table.Columns.Contains(dtCol.ColumnName) Then FnRow()(dtCol) = drRec(dtCol.ColumnName)
             Next
             ProcSetCtl("HDU_PK_ID", drRec("HDU_PK_ID") & "")
@@ -270,7 +273,7 @@ Namespace OM_INTACCTS
         Private Function FnReport(ByVal drRec As DataRow) As String
             Dim StrName As String = StrTable & "_" & drRec("HDU_PK_ID") & ".html"
             Dim SbHtml As New StringBuilder("<html><body><h3>" & StrTable & " " & HttpUtility.HtmlEncode(FnKey()) & "</h3><table border=""1"">")
-            For Each dtCol As DataColumn In dsFlds.Tables(StrTable).Columns
+            For Each dtCol As DataColumn In dsFlds.Tables(StrDsTable).Columns
                 SbHtml.Append("<tr><th>" & dtCol.ColumnName & "</th><td>" & HttpUtility.HtmlEncode(drRec(dtCol.ColumnName) & "") & "</td></tr>")
             Next
             Directory.CreateDirectory(HttpContext.Current.Server.MapPath("/Reports"))
