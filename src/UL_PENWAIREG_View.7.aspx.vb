@@ -329,7 +329,7 @@ Partial Public Class UL_PENWAIREG_View
             Dim XDoc As New XmlDocument
             XDoc.LoadXml(XMLStr)
             'Fetching the Relavent Node
-            Dim TempElmt As Xml.XmlElement
+            Dim TempElmt As XmlElement
             ' Only the first element with TagName changes. If none exists, TempElmt is Nothing and
             ' an error is raised.
             TempElmt = XDoc.GetElementsByTagName(TagName).Item(0)
@@ -348,7 +348,7 @@ Partial Public Class UL_PENWAIREG_View
             Dim XDoc As New XmlDocument
             XDoc.LoadXml(Str)
             'Fetching the Relavent Node
-            Dim TempNdLst As Xml.XmlNodeList
+            Dim TempNdLst As XmlNodeList
             TempNdLst = XDoc.GetElementsByTagName(TagName)
             If TempNdLst.Count > 0 Then
                 ' Returns the inner XML of the first match only.

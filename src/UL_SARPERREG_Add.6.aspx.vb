@@ -198,7 +198,7 @@ Partial Public Class UL_SARPERREG_Add
 
     Private Function FnMsgBoxSettings(ByVal XDoc As XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
         Try
-            Dim ChildNode As Xml.XmlNode
+            Dim ChildNode As XmlNode
             ' GET THE ROOT NODE <ERRMSG>
             ChildNode = XDoc.SelectSingleNode("ERRMSG")
             ChildNode = ChildNode.Item("MSGBOXSET")

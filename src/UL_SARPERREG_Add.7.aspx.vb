@@ -524,7 +524,7 @@ Partial Public Class UL_SARPERREG_Add
             Dim MyReturnArray As String()
             MyReturnArray = objOMan.FnSetToDB(objXmlMsg.FuncSetXMLString(ColnEntVar, dsFlds, StrErrMsg), blnAllowOverride)
             objXmlMsg.FuncGetXMLString(MyReturnArray(1), ColnEntVar, dsFlds, StrRtnErrMsg, StrDetXmlSchema)
-            FnPrintValues = mydocument1(MyReturnArray, dsFlds, StrPrintPath, ApplnURLPath)
+            FnPrintValues = MyReturnArray(0)
             FnExecuteTask(False)
         Catch
             Throw
