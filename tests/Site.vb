@@ -71,6 +71,8 @@ End Module
 Public Class Browser
     Public ReadOnly Cookies As New CookieContainer()
     Public ReadOnly Client As HttpClient
+    ' Path and query of the last page answered, after redirects.
+    Public LastUrl As String
 
     Public Sub New()
         Client = New HttpClient(New HttpClientHandler With {.CookieContainer = Cookies, .AllowAutoRedirect = True})
@@ -84,18 +86,19 @@ Public Class Browser
     ' Response text; a non-2xx status throws with the page (e.g. the ASP.NET error page) in the message.
     Private Function Body(r As HttpResponseMessage) As String
         Dim s As String = r.Content.ReadAsStringAsync().GetAwaiter().GetResult()
+        LastUrl = r.RequestMessage.RequestUri.PathAndQuery.TrimStart("/"c)
         If Not r.IsSuccessStatusCode Then Throw New HttpRequestException(CInt(r.StatusCode) & " " & r.RequestMessage.RequestUri.ToString() & vbLf & s)
         Return s
     End Function
 
-    ' Posts the page's form back as __doPostBack(eventTarget,'') would: hidden/text/checked inputs, textareas and
+    ' Posts the page's form back as __doPostBack(eventTarget,'') would: enabled hidden/text/checked inputs, textareas and
     ' selected options as rendered, overridden by fields (keyed by name, e.g. "ctl00$Main$txtName").
     Public Function PostBack(html As String, path As String, fields As Dictionary(Of String, String), Optional eventTarget As String = "") As String
         Dim f As New Dictionary(Of String, String)
         For Each m As Match In Regex.Matches(html, "<input\b" & TagRest, RegexOptions.IgnoreCase)
             Dim t As String = If(Attr(m.Value, "type"), "text").ToLower()
             Dim n As String = Attr(m.Value, "name")
-            If n Is Nothing Then Continue For
+            If n Is Nothing OrElse Regex.IsMatch(m.Value, "\sdisabled\b", RegexOptions.IgnoreCase) Then Continue For
             If t = "hidden" OrElse t = "text" OrElse t = "password" OrElse
                ((t = "checkbox" OrElse t = "radio") AndAlso Regex.IsMatch(m.Value, "\schecked\b", RegexOptions.IgnoreCase)) Then
                 f(n) = If(Attr(m.Value, "value"), If(t = "checkbox" OrElse t = "radio", "on", ""))
@@ -143,7 +146,13 @@ Public Class Register
     Public Function Tool(letter As String, Optional fields As Dictionary(Of String, String) = Nothing) As String
         Dim f As New Dictionary(Of String, String)(If(fields, New Dictionary(Of String, String)))
         f("ToolTxt") = letter
-        Html = Web.PostBack(Html, Path, f, "btnToolHidden")
+        Return Post("btnToolHidden", f)
+    End Function
+
+    ' Posts the page back through button (its __doPostBack) and follows to where it leads.
+    Public Function Post(button As String, fields As Dictionary(Of String, String)) As String
+        Html = Web.PostBack(Html, Path, fields, button)
+        Path = Web.LastUrl
         Return Html
     End Function
 

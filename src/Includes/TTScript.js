@@ -16,7 +16,7 @@ var objTB = {
               ['E', 'Execute'], ['L', 'Clear'], ['Z', 'Cancel']],
     // current mode (ToolTxt) -> letters that are enabled; other modes use 'Z'
     modes: { 'Z': 'NMDVGUHPE', 'N': 'FCLZ', 'M': 'FCLZ', 'G': 'FCLZ', 'F': 'FCLZ',
-             'U': 'ARZ', 'H': 'Z', 'V': 'Z', 'D': 'CZ' },
+             'U': 'ARZ', 'H': 'Z', 'V': 'MDZ' },
 
     Build: function (scrType) {
         var bar = fnEl('divToolbar'), i, b;

@@ -38,9 +38,21 @@ Namespace OM_INTACCTS
 
 #Region "Calls from the pages"
 
+        ''' <summary>
+        ''' A View page hands an action over to the Add page as Session(screen &amp; "CALLED") = letter, with its
+        ''' record still in Session(screen &amp; "Dsflds"): the Add page then opens on that record.
+        ''' </summary>
         Public Function FnInitPage(ByVal StrXML As String, ByVal blnAllowOverride As Boolean) As String()
             Try
                 ProcLoad(StrXML)
+                Dim dsView As DataSet = HttpContext.Current.Session(FnEnt("evScrId") & "Dsflds")
+                If Len(HttpContext.Current.Session(FnEnt("evScrId") & "CALLED") & "") = 1 AndAlso Not dsView Is Nothing AndAlso dsView.Tables.Contains(StrDsTable) Then
+                    For Each StrCol As String In StrKeyCols
+                        FnRow()(StrCol) = dsView.Tables(StrDsTable).Rows(0)(StrCol)
+                    Next
+                    Dim drRec As DataRow = If(FnFind("U"), FnFind("A"))
+                    If Not drRec Is Nothing Then ProcShow(drRec)
+                End If
                 Return FnReply("-1")
             Catch
                 Throw

@@ -1,14 +1,15 @@
 -- WELNONO seed rows: one bank and branch, a maker and a checker, the menus, screens and texts.
 INSERT INTO SAM_tBank (BnkName, CmpName, PrdDesc) SELECT 'WELNONO Bank', 'WELNONO Co-operative Bank Ltd', 'Loan unit registers' WHERE NOT EXISTS (SELECT 1 FROM SAM_tBank);
 INSERT INTO SAM_tBranch VALUES ('001', 'Main Branch', 'INR', 'en-GB', '14/12/2026') ON CONFLICT DO NOTHING;
-INSERT INTO SAM_tUser VALUES ('MAKER1', 'maker1', 'MAKER', '001', 'en-GB'), ('CHECKER1', 'checker1', 'CHECKER', '001', 'en-GB') ON CONFLICT DO NOTHING;
+INSERT INTO SAM_tUser VALUES ('MAKER1', 'maker1', 'MAKER', '001', 'en-GB'), ('CHECKER1', 'checker1', 'CHECKER', '001', 'en-GB'),
+('VIEWER1', 'viewer1', 'VIEWER', '001', 'en-GB') ON CONFLICT DO NOTHING;
 
 INSERT INTO SAM_tMenu VALUES
 ('HOME', NULL, '', '', '/UI_Home.aspx', 'M', 'Home', 0),
 ('M_LAM', 'HOME', 'LAM', 'Loans / Loan application master', '/UL_LoanAppMaster_Add.aspx', 'S', 'Loan application master', 1)
 ON CONFLICT DO NOTHING;
 INSERT INTO SAM_tMenuRights VALUES
-('MAKER', 'HOME', 'M'), ('CHECKER', 'HOME', 'C'),
+('MAKER', 'HOME', 'M'), ('CHECKER', 'HOME', 'C'), ('VIEWER', 'HOME', 'V'),
 ('MAKER', 'M_LAM', 'M'), ('CHECKER', 'M_LAM', 'C')
 ON CONFLICT DO NOTHING;
 INSERT INTO SAM_tScreen VALUES
