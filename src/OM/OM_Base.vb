@@ -112,14 +112,14 @@ Namespace OM_INTACCTS
                 If InStr("FCARP", Right(StrTag, 1)) > 0 AndAlso FnKey() = "" Then Return FnMsg("0", "OM006", "Validations", String.Join(", ", StrKeyCols))
                 Select Case Right(StrTag, 1)
                     Case "F"
-                        DAComCon.FnExecute("DELETE FROM " & StrTable & " WHERE RecStatus = 'D' AND MakerId = @p0 AND " & FnKeyWhere(1), FnKeyArgs(FnEnt("evUsrId")))
+                        ProcDropDraft()
                         ProcShow(FnInsert("D", StrMode))
                         Return FnMsg("-1", "OM002", "Process")
                     Case "C"
                         If Not FnFind("U") Is Nothing Then Return FnMsg("0", "OM009", "Validations")
                         If StrMode = "N" And Not FnFind("A") Is Nothing Then Return FnMsg("0", "OM007", "Validations")
                         If StrMode = "M" And FnFind("A") Is Nothing Then Return FnMsg("0", "OM008", "Validations")
-                        DAComCon.FnExecute("DELETE FROM " & StrTable & " WHERE RecStatus = 'D' AND MakerId = @p0 AND " & FnKeyWhere(1), FnKeyArgs(FnEnt("evUsrId")))
+                        ProcDropDraft()
                         ProcShow(FnInsert("U", StrMode))
                         Return FnMsg("-1", "OM001", "Process")
                     Case "A", "R"
@@ -265,6 +265,11 @@ Namespace OM_INTACCTS
             Next
             Return DAComCon.FnGetTable("INSERT INTO " & StrTable & " (" & String.Join(", ", StrCols) & ") VALUES (" & String.Join(", ", StrParams) & ") RETURNING *", ObjArgs.ToArray).Rows(0)
         End Function
+
+        ''' <summary>Removes the maker's draft of the record.</summary>
+        Private Sub ProcDropDraft()
+            DAComCon.FnExecute("DELETE FROM " & StrTable & " WHERE RecStatus = 'D' AND MakerId = @p0 AND " & FnKeyWhere(1), FnKeyArgs(FnEnt("evUsrId")))
+        End Sub
 
         Private Sub ProcSetStatus(ByVal ObjId As Object, ByVal StrStatus As String)
             DAComCon.FnExecute("UPDATE " & StrTable & " SET RecStatus = @p0, CheckerId = @p1, CheckerDate = @p2 WHERE HDU_PK_ID = @p3", StrStatus, FnEnt("evUsrId"), FnEnt("evDateTime"), ObjId)
