@@ -273,6 +273,7 @@ Namespace OM_INTACCTS
 
         Private Sub ProcSetStatus(ByVal ObjId As Object, ByVal StrStatus As String)
             DAComCon.FnExecute("UPDATE " & StrTable & " SET RecStatus = @p0, CheckerId = @p1, CheckerDate = @p2 WHERE HDU_PK_ID = @p3", StrStatus, FnEnt("evUsrId"), FnEnt("evDateTime"), ObjId)
+            ProcSetEnt("evRecStatus", objTdll.FNReadResource("RS_" & StrStatus, FnEnt("evUsrBrwLang"), "MSG"))
         End Sub
 
         ''' <summary>Puts a stored version into the page's record, its status and who changed it last.</summary>
