@@ -161,6 +161,7 @@ Public Class OM_AcctTransaction1
             If strOprID = "" Then
                 strConn = objBConfg.GetCnStr
                 objTxn.FuncCreateConnection(Session("UNQID"), strConn)
+                strTempVchType = New INTACCTS.DAL.DAL_AcctTransaction_TDS().FnGetOprVchType(Session("UNQID"), strPrdID)
                 objTxn.FuncCloseConnection(Session("UNQID"))
                 If strTempVchType(0) <> "-1" Then
                     strOprID = strTempVchType(0)

@@ -144,6 +144,7 @@ Public Class OM_AcctTransaction_TDS
             If OprId = "" Then
                 strConn = objBConfg.GetCnStr()
                 Call objTxn.FuncCreateConnection(Session.Item("UNQID"), strConn)
+                GLHrds = objDalTxn.FnGetOprVchType(Session.Item("UNQID"), strPrdID)
                 Call objTxn.FuncCloseConnection(Session.Item("UNQID"))
 
                 If GLHrds(0) <> "-1" Then

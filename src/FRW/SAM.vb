@@ -122,6 +122,19 @@ End Namespace
 
 Namespace DAL_THEMEPROCBS
     Public Class clsTHEMEPROCBS
+        ''' <summary>
+        ''' GetIt for AJAX callers: the entry's parts are split by StrDelimiter; ColParam gets the
+        ''' collection of FnGetItCommon, Nothing when no screen matches. Returns the screen's URL, or "".
+        ''' </summary>
+        Public Function FnGetItCommonForAJAX(ByVal StrGetItVal As String, ByVal StrScrId As String, ByVal StrUsrId As String, ByVal StrJobRole As String, ByRef ColParam As Collection, ByVal StrDelimiter As String) As String
+            Try
+                Dim ObjUI As New clsUIFunctions
+                ColParam = ObjUI.FnGetItCommon(Replace(StrGetItVal, StrDelimiter, ObjUI.FnGetDelimiter("GetIt")), StrScrId, StrUsrId, StrJobRole)
+                Return If(ColParam Is Nothing, "", ColParam("PageType"))
+            Catch
+                Throw
+            End Try
+        End Function
     End Class
 End Namespace
 

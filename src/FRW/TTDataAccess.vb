@@ -50,5 +50,51 @@ Namespace Global.TTDataAccess.FRW.TTDataAccess
                 Throw
             End Try
         End Function
+
+        Private Shared ColCon As New Dictionary(Of String, NpgsqlConnection)
+
+        ''' <summary>Opens a connection kept under the unique id until FuncCloseConnection; FnGetConTable runs on it.</summary>
+        Public Shared Sub FuncCreateConnection(ByVal StrUnqId As String, ByVal StrCnStr As String)
+            Try
+                FuncCloseConnection(StrUnqId)
+                Dim Con As New NpgsqlConnection(StrCnStr)
+                Con.Open()
+                SyncLock ColCon
+                    ColCon(StrUnqId & "") = Con
+                End SyncLock
+            Catch
+                Throw
+            End Try
+        End Sub
+
+        Public Shared Sub FuncCloseConnection(ByVal StrUnqId As String)
+            Try
+                SyncLock ColCon
+                    If ColCon.ContainsKey(StrUnqId & "") Then
+                        ColCon(StrUnqId & "").Dispose()
+                        ColCon.Remove(StrUnqId & "")
+                    End If
+                End SyncLock
+            Catch
+                Throw
+            End Try
+        End Sub
+
+        ''' <summary>Runs a query on the connection opened under the unique id and returns its rows.</summary>
+        Public Shared Function FnGetConTable(ByVal StrUnqId As String, ByVal StrSql As String, ByVal ParamArray Args() As Object) As DataTable
+            Try
+                Dim dtTbl As New DataTable
+                Dim Con As NpgsqlConnection
+                SyncLock ColCon
+                    Con = ColCon(StrUnqId & "")
+                End SyncLock
+                Using Rdr As NpgsqlDataReader = FnCommand(Con, StrSql, Args).ExecuteReader()
+                    dtTbl.Load(Rdr)
+                End Using
+                Return dtTbl
+            Catch
+                Throw
+            End Try
+        End Function
     End Class
 End Namespace

@@ -1,0 +1,1 @@
+<%@ WebService Language="VB" CodeBehind="OM_AcctTransaction1.asmx.vb" Class="WELNONO.OM_AcctTransaction1" %>
