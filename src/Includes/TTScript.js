@@ -35,6 +35,8 @@ var objTB = {
 
     fnChangeTBBtn: function (scrType) {
         var mode = fnVal('ToolTxt'), allowed, i, b;
+        // Clear keeps the operation the page is in, which PrevToolTxt holds.
+        if (mode === 'L') { mode = fnVal('PrevToolTxt'); }
         allowed = this.modes.hasOwnProperty(mode) ? this.modes[mode] : this.modes['Z'];
         for (i = 0; i < this.buttons.length; i++) {
             b = fnEl('tb' + this.buttons[i][0]);
@@ -44,7 +46,7 @@ var objTB = {
 
     fnClickHandler: function (letter) {
         return function () {
-            fnSetVal('PrevToolTxt', fnVal('ToolTxt'));
+            if (fnVal('ToolTxt') !== 'L') { fnSetVal('PrevToolTxt', fnVal('ToolTxt')); }
             fnSetVal('ToolTxt', letter);
             fnOnProcessStart();
             fnEl('btnToolHidden').click();
