@@ -18,9 +18,11 @@ Public Class BdpRephaseStaffLoanTests
     ' Maker New + Confirm with the fields; returns the page after Confirm.
     Private Shared Function NewConfirm(page As String, fields As Dictionary(Of String, String)) As Register
         Dim Reg As New Register("maker1", "maker1", page)
-        Reg.Tool("N")
+        Dim Key As String = fields("TXTSI_No")
+        Reg.Tool("N", F("TXTSI_No", Key))
+        fields.Remove("TXTSI_No")
         Reg.Tool("C", fields)
-        Assert.Contains("Record " & fields("TXTSI_No") & " is saved and waits for authorisation.", Reg.Message())
+        Assert.Contains("Record " & Key & " is saved and waits for authorisation.", Reg.Message())
         Return Reg
     End Function
 

@@ -25,8 +25,8 @@ Public Class LifeCycleTests
     ' A new record confirmed by the maker and, unless pending, approved by the checker.
     Private Shared Function Stored(key As String, customer As String, Optional approve As Boolean = True) As String
         Dim Reg As Register = Maker()
-        Reg.Tool("N")
-        Reg.Tool("C", Fields("TXTSI_No", key, "TXTCustomer_ID", customer))
+        Reg.Tool("N", Fields("TXTSI_No", key))
+        Reg.Tool("C", Fields("TXTCustomer_ID", customer))
         If approve Then
             Reg = Checker()
             Reg.Tool("U", Fields("TXTSI_No", key))
@@ -57,6 +57,7 @@ Public Class LifeCycleTests
         Assert.True(Disabled(Reg.Html, "TXTCustomer_ID"))
         Reg.Tool("A")
         Assert.Contains("is authorised", Reg.Message())
+        Reg.Tool("Z")
         Reg.Tool("U", Fields("TXTSI_No", KeyR))
         Reg.Tool("R")
         Assert.Equal("AN:CUS-A", Versions(KeyA))
@@ -80,6 +81,7 @@ Public Class LifeCycleTests
         Reg.Tool("U", Fields("TXTSI_No", Key))
         Reg.Tool("A")
         Assert.Equal("HN:OLD,AM:NEW", Versions(Key))
+        Reg.Tool("Z")
         Reg.Tool("H", Fields("TXTSI_No", Key))
         Assert.Equal("OLD", Field(Reg.Html, "TXTCustomer_ID"))
     End Sub
@@ -107,6 +109,7 @@ Public Class LifeCycleTests
         Reg.Tool("U", Fields("TXTSI_No", Key))
         Reg.Tool("A")
         Assert.Equal("HN:GONE,HD:GONE", Versions(Key))
+        Reg.Tool("Z")
         Reg.Tool("M", Fields("TXTSI_No", Key))
         Assert.Contains("is not found", Reg.Message())
     End Sub
@@ -115,8 +118,8 @@ Public Class LifeCycleTests
     Public Sub Draft_ComesBackEditable_AndConfirmsAsNewRecord()
         Dim Key As String = "LF" & Run
         Dim Reg As Register = Maker()
-        Reg.Tool("N")
-        Reg.Tool("F", Fields("TXTSI_No", Key, "TXTCustomer_ID", "DRAFTED"))
+        Reg.Tool("N", Fields("TXTSI_No", Key))
+        Reg.Tool("F", Fields("TXTCustomer_ID", "DRAFTED"))
         Assert.Equal("DN:DRAFTED", Versions(Key))
         Reg = Maker()
         Reg.Tool("G", Fields("TXTSI_No", Key))
@@ -155,10 +158,10 @@ Public Class LifeCycleTests
     <Fact>
     Public Sub ClearCancelAndExecute_ClearFormWithoutMessage()
         Dim Reg As Register = Maker()
-        Reg.Tool("N")
-        Reg.Tool("L", Fields("TXTSI_No", "X1", "TXTCustomer_ID", "TYPED"))
+        Reg.Tool("N", Fields("TXTSI_No", "LX" & Run))
+        Reg.Tool("L", Fields("TXTCustomer_ID", "TYPED"))
         Assert.Equal("", Field(Reg.Html, "TXTCustomer_ID"))
-        Reg.Tool("Z", Fields("TXTSI_No", "X1", "TXTCustomer_ID", "TYPED"))
+        Reg.Tool("Z")
         Assert.Equal("", Field(Reg.Html, "TXTSI_No"))
         Reg.Tool("E")
         Assert.Equal("", Reg.Message())

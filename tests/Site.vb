@@ -115,6 +115,7 @@ Public Class Browser
             If n IsNot Nothing AndAlso o.Success Then f(n) = If(Attr(o.Value, "value"), "")
         Next
         For Each kv As KeyValuePair(Of String, String) In fields
+            If Regex.IsMatch(html, "<(input|textarea|select)(?=[^>]*\sname=""" & Regex.Escape(kv.Key) & """)[^>]*\sdisabled", RegexOptions.IgnoreCase) Then Throw New InvalidOperationException(kv.Key & " is disabled: a browser cannot post it")
             f(kv.Key) = kv.Value
         Next
         f("__EVENTTARGET") = eventTarget

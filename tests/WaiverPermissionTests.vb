@@ -20,10 +20,8 @@ Public Class WaiverPermissionTests
     ' The maker's New + Confirm of record key with the fields kv.
     Private Shared Function Confirmed(page As String, key As String, ParamArray kv() As String) As Register
         Dim Reg As New Register("maker1", "maker1", page)
-        Reg.Tool("N")
-        Dim f As Dictionary(Of String, String) = Fields(kv)
-        f("TXTSI_No") = key
-        Reg.Tool("C", f)
+        Reg.Tool("N", Fields("TXTSI_No", key))
+        Reg.Tool("C", Fields(kv))
         Return Reg
     End Function
 
@@ -61,8 +59,9 @@ Public Class WaiverPermissionTests
         Dim Reg As Register = Confirmed(PWR, Key, "TXTLANo", "LA9", "TTNPenalty_Waived", "1500.25", "TTDDat_Of_Sanction", "02/12/2026")
         Assert.Contains("Record " & Key & " is saved and waits for authorisation.", Reg.Message())
         Assert.Equal("UN:LA9:1500.25:02/12/2026:MAKER1", Scalar("SELECT RecStatus || OprtnTag || ':' || LANo || ':' || Penalty_Waived || ':' || Dat_Of_Sanction || ':' || MakerId FROM CRT_tPenWaiReg WHERE SI_No = @p0", Key))
+        Reg.Tool("Z")
         Reg.Tool("N")
-        Reg.Tool("C", Fields("TXTSI_No", "", "TXTLANo", "LA0"))
+        Reg.Tool("C", Fields("TXTLANo", "LA0"))
         Assert.Contains("Enter SI_No.", Reg.Message())
     End Sub
 
@@ -72,8 +71,9 @@ Public Class WaiverPermissionTests
         Dim Reg As Register = Confirmed(SPR, Key, "TXTBDPSanRef", "BDP7", "TTNLoan_Amt_Sanctioned", "250000.5", "TTDAs_On_Date", "03/12/2026")
         Assert.Contains("Record " & Key & " is saved and waits for authorisation.", Reg.Message())
         Assert.Equal("UN:BDP7:250000.5:03/12/2026:MAKER1", Scalar("SELECT RecStatus || OprtnTag || ':' || BDPSanRef || ':' || Loan_Amt_Sanctioned || ':' || As_On_Date || ':' || MakerId FROM CRT_tSARFPERREG WHERE SI_No = @p0", Key))
+        Reg.Tool("Z")
         Reg.Tool("N")
-        Reg.Tool("C", Fields("TXTSI_No", "", "TXTBDPSanRef", "BDP0"))
+        Reg.Tool("C", Fields("TXTBDPSanRef", "BDP0"))
         Assert.Contains("Enter SI_No.", Reg.Message())
     End Sub
 
