@@ -16,7 +16,7 @@ var objTB = {
               ['E', 'Execute'], ['L', 'Clear'], ['Z', 'Cancel']],
     // current mode (ToolTxt) -> letters that are enabled; other modes use 'Z'
     modes: { 'Z': 'NMDVGUHPE', 'N': 'FCLZ', 'M': 'FCLZ', 'G': 'FCLZ', 'F': 'FCLZ',
-             'U': 'ARZ', 'H': 'Z', 'V': 'Z', 'D': 'CZ' },
+             'U': 'ARZ', 'H': 'Z', 'V': 'MPZ', 'D': 'CZ' },
 
     Build: function (scrType) {
         var bar = fnEl('divToolbar'), i, b;
@@ -157,8 +157,11 @@ function FnSessionEnded() {
     FnLinkUp('/UI_login.aspx');
 }
 
-function FnOpenWindow(url, name, features) {
-    return window.open(url, name, features);
+// Opens a child screen of the child menu (the parts ChildMenu.xsl put in HDNCommon) in this
+// window, as a child page; its Up button comes back to the parent.
+function FnOpenWindow(url, acr, mid, scr, mpt) {
+    FnLinkUp(url + '?ACR=' + encodeURIComponent(acr || '') + '&MID=' + encodeURIComponent(mid || '') +
+        '&SCR=' + encodeURIComponent(scr || '') + '&MPT=' + encodeURIComponent(mpt || '') + '&CHILD=YES');
 }
 
 /* ---- processing indicator ------------------------------------------- */
