@@ -267,7 +267,7 @@ Partial Class UL_Arbitration_Add
                 .Item("mortgagorname_GridRecCnt") = CType(GRDmortgagorname, AdvanceGrid.EntryGrid).GetRecCnt
                 .Item("mno3") = CType(TXTmno3, TextBox).Text.ToString
                 .Item("sdwo3") = CType(TXTsdwo3, TextBox).Text.ToString
-                .Item("businessaddress3") = HDNhdnbusinessaddressread3.Value.ToString
+                .Item("businessaddress3") = HDNhdnbusinessaddress3.Value.ToString
                 .Item("residenceaddress3") = HDNhdnresidenceaddress3.Value.ToString
                 .Item("gurantorname_GrdXml") = CType(GRDgurantorname, AdvanceGrid.EntryGrid).GetGridXml
                 .Item("gurantorname_TotXml") = CType(GRDgurantorname, AdvanceGrid.EntryGrid).GetTotXml

@@ -69,7 +69,7 @@ Partial Public Class UL_Arbitration_Add
 
             DirectCast((TXTmno3), TextBox).Text = FnChkDBNull(drrow("mno3"), "String")
             DirectCast((TXTsdwo3), TextBox).Text = FnChkDBNull(drrow("sdwo3"), "String")
-            HDNhdnbusinessaddressread3.Value = FnChkDBNull(drrow("businessaddress3"), "String")
+            HDNhdnbusinessaddress3.Value = FnChkDBNull(drrow("businessaddress3"), "String")
             HDNhdnresidenceaddress3.Value = FnChkDBNull(drrow("residenceaddress3"), "String")
             GRDgurantorname.GetGridXml = FnChkDBNull(drrow("gurantorname_GrdXml"), "String")
             GRDgurantorname.GetTotXml = FnChkDBNull(drrow("gurantorname_TotXml"), "String")

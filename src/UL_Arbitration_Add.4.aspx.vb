@@ -223,7 +223,7 @@ Partial Public Class UL_Arbitration_Add
             dsFlds = Nothing
             objAudTrl = Nothing
             objSecurity = Nothing
-            ObjWELNONO = Nothing
+            ObjTHEMEPROCBS = Nothing
             objXmlMsg = Nothing
             ObjOmMgr = Nothing
             ColnEntVar = Nothing
@@ -349,16 +349,16 @@ Partial Public Class UL_Arbitration_Add
         Try
             Dim strShowAddress As String
 
-            HDNhdnbusinessaddressread3.Value = FnChangeAttrib(HDNhdnbusinessaddressread3.Value)
+            HDNhdnbusinessaddress3.Value = FnChangeAttrib(HDNhdnbusinessaddress3.Value)
 
             If (ToolTxt.Value = "V" Or ToolTxt.Value = "U" Or ToolTxt.Value = "H") Then
                 HDNhdnbusinessaddressread3.Value = "Y"
             End If
 
             strShowAddress = ("<script language='javascript'>var objAdd=new Object(); var argobject=new Object();" & _
-      "argobject.strtag=document.getElementById('HDNhdnbusinessaddressread3').value; argobject.str=document.getElementById('HDNhdnbusinessaddressread3').value; " & _
+      "argobject.strtag=document.getElementById('HDNhdnbusinessaddressread3').value; argobject.str=document.getElementById('HDNhdnbusinessaddress3').value; " & _
     "objAdd=window.showModalDialog('/Includes/UL_Address.aspx',argobject, 'dialogHeight: 270px; dialogWidth: 600px;edge: Sunken;directories=no;center: Yes;help: no;scrollbars=no; resizable: No; status: no;toolbar=no;menubar=no;location=no; modal=yes;titlebar=no;');" & _
-    "document.getElementById('HDNhdnbusinessaddressread3').value=objAdd.str;document.getElementById('ADDbusinessaddress3').focus();</script>")
+    "document.getElementById('HDNhdnbusinessaddress3').value=objAdd.str;document.getElementById('ADDbusinessaddress3').focus();</script>")
 
             RegisterStartupScript("Address", strShowAddress)
 

@@ -274,13 +274,13 @@ Partial Public Class UL_Arbitration_Add
         End Try
     End Sub
 
-    Private Sub ProcAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal DView As DataView)
+    Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         Dim strPrefix As String
         Try
             Dim int As Integer
             Dim strpath As String
-            Dim n As Xml.XmlNode
-            Dim nl As Xml.XmlNodeList
+            Dim n As XmlNode
+            Dim nl As XmlNodeList
             For int = 0 To DView.Count - 1
                 strpath = "DETAIL/Table[PageCtlName='" & Mid(DView(int).Item("Name"), strPrefix.Length + 2) & "']/PageCtlName"
                 n = xmlDoc.SelectSingleNode(strpath)
@@ -302,9 +302,9 @@ Partial Public Class UL_Arbitration_Add
             Dim relation As DataRelation
             Dim i As Integer
             Dim strXml As String
-            Dim xmlDoc As Xml.XmlDocument
+            Dim xmlDoc As XmlDocument
             Dim strMenuId As String
-            xmlDoc = New Xml.XmlDocument
+            xmlDoc = New XmlDocument
             If Not Request.QueryString("MID") = "" Then
                 strMenuId = Request.QueryString("MID")
             Else

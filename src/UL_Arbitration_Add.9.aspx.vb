@@ -245,10 +245,10 @@ Partial Public Class UL_Arbitration_Add
     End Function
 
 
-    Private Function FnAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+    Private Function FnAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Dim varFound As Boolean
-        Dim xmlNode As Xml.XmlNode
-        Dim xmlNodeLst As Xml.XmlNodeList
+        Dim xmlNode As XmlNode
+        Dim xmlNodeLst As XmlNodeList
         Dim xPath As String
         Try
             varFound = False

@@ -36,8 +36,8 @@ Partial Public Class UL_SARFAESI_Add
     Dim objTdll As New THEMEPROCBSFRW.FRW.TTDeveloper.StrManip
 
     Dim blnHasChildPage As Boolean = False
-    Dim StrOpenPageName As String = "UL_Arbitration_View.aspx"
-    Dim StrAddPageName As String = "UL_Arbitration_Add.aspx"
+    Dim StrOpenPageName As String = "UL_SARFAESI_View.aspx"
+    Dim StrAddPageName As String = "UL_SARFAESI_Add.aspx"
 
     ''' <summary>
     ''' ASP.NET builds a new instance of this page for every request, so all the fields above start

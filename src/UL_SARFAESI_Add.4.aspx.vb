@@ -429,7 +429,7 @@ Partial Public Class UL_SARFAESI_Add
             dsFlds = Nothing
             objAudTrl = Nothing
             objSecurity = Nothing
-            ObjWELNONO = Nothing
+            ObjTHEMEPROCBS = Nothing
             objXmlMsg = Nothing
             ObjOmMgr = Nothing
             ColnEntVar = Nothing

@@ -240,7 +240,7 @@ Namespace OM_INTACCTS
         End Function
 
         ''' <summary>Stores the page's record as a new version and returns it.</summary>
-        Private Function FnInsert(ByVal StrStatus As String, ByVal StrOprtn As String) As DataRow
+        Protected Overridable Function FnInsert(ByVal StrStatus As String, ByVal StrOprtn As String) As DataRow
             Dim StrCols As New List(Of String)({"RecStatus", "OprtnTag", "MakerId", "MakerDate"})
             Dim ObjArgs As New List(Of Object)({StrStatus, StrOprtn, FnEnt("evUsrId"), FnEnt("evDateTime")})
             For Each dtCol As DataColumn In dsFlds.Tables(StrDsTable).Columns
@@ -259,7 +259,7 @@ Namespace OM_INTACCTS
         End Sub
 
         ''' <summary>Puts a stored version into the page's record, its status and who changed it last.</summary>
-        Private Sub ProcShow(ByVal drRec As DataRow)
+        Protected Overridable Sub ProcShow(ByVal drRec As DataRow)
             For Each dtCol As DataColumn In dsFlds.Tables(StrDsTable).Columns
                 If drRec.Table.Columns.Contains(dtCol.ColumnName) Then FnRow()(dtCol) = drRec(dtCol.ColumnName)
             Next
