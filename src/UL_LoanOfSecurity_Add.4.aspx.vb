@@ -200,12 +200,12 @@ Partial Public Class UL_LoanOfSecurity_Add
     ''' no matches.
     ''' </summary>
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
-        Dim XDoc As Xml.XmlDocument
-        Dim xmlNdTmp As Xml.XmlNode
-        Dim xmlNL As Xml.XmlNodeList
+        Dim XDoc As XmlDocument
+        Dim xmlNdTmp As XmlNode
+        Dim xmlNL As XmlNodeList
         Dim Count As Integer
         Try
-            XDoc = New Xml.XmlDocument
+            XDoc = New XmlDocument
             XDoc.LoadXml(StrXML)
             xmlNdTmp = XDoc.SelectSingleNode("ERRMSG")
             Count = xmlNdTmp.SelectNodes(MsgType).Count
@@ -221,9 +221,9 @@ Partial Public Class UL_LoanOfSecurity_Add
     ''' Requires ERRMSG/MSGBOXSET with BTNTYPE, DEFFOCUS and DEFEVENT children. The ByRef
     ''' outputs are filled in that order.
     ''' </summary>
-    Private Function FnMsgBoxSettings(ByVal XDoc As Xml.XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
+    Private Function FnMsgBoxSettings(ByVal XDoc As XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
         Try
-            Dim xmlNL As Xml.XmlElement
+            Dim xmlNL As XmlElement
             xmlNL = XDoc.SelectSingleNode("ERRMSG").Item("MSGBOXSET")
             StrBtnType = xmlNL.Item("BTNTYPE").InnerText
             StrDefFocus = xmlNL.Item("DEFFOCUS").InnerText
@@ -239,14 +239,14 @@ Partial Public Class UL_LoanOfSecurity_Add
     ''' it is present, and otherwise from Action.
     ''' </summary>
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
-        Dim XDoc As Xml.XmlDocument
-        Dim xmlNdTmp As Xml.XmlNode
+        Dim XDoc As XmlDocument
+        Dim xmlNdTmp As XmlNode
         Dim strShwMsg As String, BtnType As String
         Dim DefFocus As String, DefEvent As String, GridValidate As Boolean
         Dim StrScrtype As String
 
         Try
-            XDoc = New Xml.XmlDocument
+            XDoc = New XmlDocument
             XDoc.LoadXml(StrRtnErrMsg)
             xmlNdTmp = XDoc.SelectSingleNode("ERRMSG")
 
@@ -340,11 +340,11 @@ Partial Public Class UL_LoanOfSecurity_Add
     End Function
 
     Private Function FnSetTagValue(ByVal XMLStr As String, ByVal TagName As String, ByVal value As String) As String
-        Dim XDoc As Xml.XmlDocument
-        Dim xmlNLst As Xml.XmlNodeList
-        Dim XMLNde As Xml.XmlElement
+        Dim XDoc As XmlDocument
+        Dim xmlNLst As XmlNodeList
+        Dim XMLNde As XmlElement
         Try
-            XDoc = New Xml.XmlDocument
+            XDoc = New XmlDocument
             XDoc.LoadXml(XMLStr)
             ' Item(0) is Nothing when the tag is absent, and the next line then fails.
             XMLNde = XDoc.GetElementsByTagName(TagName).Item(0)

@@ -291,7 +291,7 @@ Partial Public Class UL_LoanOfSecurity_Add
 	'' Purpose: To Generate the textfield caption.Get from viewstate.  
 	''
 	''-----------------------------------------------------------------------------------
-	Private Function FnAsgnCaptn(ByRef xmlDoc As Xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+	Private Function FnAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
 		'once a control is successfully replaced set to true.
 		Dim blnBind As Boolean
 		Dim XmlSrchStr As String

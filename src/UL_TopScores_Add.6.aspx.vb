@@ -201,7 +201,7 @@ RtnVal:
 
     Private Function FnMsgBoxSettings(ByVal XDoc As XmlDocument, ByRef StrBtnType As String, ByRef StrDefFocus As String, ByRef StrDefEvent As String)
         Try
-            Dim y As Xml.XmlElement
+            Dim y As XmlElement
             y = XDoc.SelectSingleNode("ERRMSG")("MSGBOXSET")
             StrBtnType = y.Item("BTNTYPE").InnerText
             StrDefFocus = y.Item("DEFFOCUS").InnerText
