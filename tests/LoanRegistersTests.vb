@@ -5,6 +5,11 @@ Imports Xunit
 Public Class LoanRegistersTests
     Private Shared ReadOnly Key As String = "K" & (DateTime.Now.Ticks Mod 10000000000L)
 
+    ' Posts the page back as its control's change (AutoPostBack) or button click does.
+    Private Shared Sub Post(Reg As Register, target As String, fields As Dictionary(Of String, String))
+        Reg.Html = Reg.Web.PostBack(Reg.Html, Reg.Path, fields, target)
+    End Sub
+
     <Fact>
     Public Sub TopScores_NewConfirm_StoresUnauthorisedRecord()
         Dim Reg As New Register("maker1", "maker1", "UL_TopScores_Add.aspx")
@@ -16,5 +21,46 @@ Public Class LoanRegistersTests
         Assert.Equal(97.5, Scalar("SELECT Percentge FROM CRT_tTopScores WHERE SlNo = @p0", Key))
         Assert.Equal("N", Scalar("SELECT WheReject FROM CRT_tTopScores WHERE SlNo = @p0", Key))
         Assert.Equal("02/12/2026", Scalar("SELECT PaymentDt FROM CRT_tTopScores WHERE SlNo = @p0", Key))
+    End Sub
+
+    <Fact>
+    Public Sub LoanOfSecurity_NewConfirm_StoresUnauthorisedRecord()
+        Dim Reg As New Register("maker1", "maker1", "UL_LoanOfSecurity_Add.aspx")
+        Assert.Contains(">Date Of Sanction<", Reg.Html)
+        Reg.Tool("N")
+        Reg.Tool("C", New Dictionary(Of String, String) From {{"TXTAcctID", Key}, {"TXTLODNo", "LOD9"}, {"TTNLoanAmount", "80000"}, {"TTDDateOfSanction", "03/12/2026"}, {"CBODODUnderLein", "Y"}})
+        Assert.Contains("Record " & Key & " is saved and waits for authorisation.", Reg.Message())
+        Assert.Equal("U", Scalar("SELECT RecStatus FROM CRT_tLoanOfSecurity WHERE AcctID = @p0", Key))
+        Assert.Equal(80000.0, Scalar("SELECT LoanAmount FROM CRT_tLoanOfSecurity WHERE AcctID = @p0", Key))
+        Assert.Equal("Y", Scalar("SELECT DODUnderLein FROM CRT_tLoanOfSecurity WHERE AcctID = @p0", Key))
+        Assert.Equal("001", Scalar("SELECT OprBrID FROM CRT_tLoanOfSecurity WHERE AcctID = @p0", Key))
+    End Sub
+
+    <Fact>
+    Public Sub LoanMasterStaffEntry_NewConfirm_StoresUnauthorisedRecord()
+        Dim Reg As New Register("maker1", "maker1", "UL_LoanMasterStaffEntry_Add.aspx")
+        Assert.Contains(">Moratorium Period Days<", Reg.Html)
+        Reg.Tool("N")
+        Reg.Tool("C", New Dictionary(Of String, String) From {{"TXTLonID", Key}, {"TXTName", "Ravi"}, {"TTNLonAmt", "250000"}, {"CBOVehType", "2W"}, {"CBORecType", "SAL"}, {"MULRemarks", "a" & vbCrLf & "b"}})
+        Assert.Contains("Record " & Key & " is saved and waits for authorisation.", Reg.Message())
+        Assert.Equal("U", Scalar("SELECT RecStatus FROM CRT_tLoanMasterStaff WHERE LonID = @p0", Key))
+        Assert.Equal(250000.0, Scalar("SELECT LonAmt FROM CRT_tLoanMasterStaff WHERE LonID = @p0", Key))
+        Assert.Equal("2W/SAL", Scalar("SELECT VehType || '/' || RecType FROM CRT_tLoanMasterStaff WHERE LonID = @p0", Key))
+    End Sub
+
+    <Fact>
+    Public Sub LoanMasterStaffEntry_TextChangedEventsFillTheFormFromTheBusinessLayer()
+        Dim Acct As String = "LA" & Key
+        Scalar("INSERT INTO CRT_tLoanAPPMaster (RecStatus, OprtnTag, SI_No, EMP_Name, Amount_Sanctioned, Dat_Of_Sanction, LoanAccNo) VALUES ('A', 'N', @p0, 'Meena', 50000, '05/11/2026', @p0)", Acct)
+        Dim Reg As New Register("maker1", "maker1", "UL_LoanMasterStaffEntry_Add.aspx")
+        Reg.Tool("N")
+        Post(Reg, "TXTLonAcctNo", New Dictionary(Of String, String) From {{"TXTLonID", "E" & Key}, {"TXTLonAcctNo", Acct}})
+        Assert.Equal("Meena", Field(Reg.Html, "TXTName"))
+        Assert.Equal("50000", Field(Reg.Html, "TTNLonAmt"))
+        Assert.Equal("05/11/2026", Field(Reg.Html, "TTDLonDte_TEXT"))
+        Post(Reg, "TXTMoratPrdDays", New Dictionary(Of String, String) From {{"TXTMoratPrdMnth", "2"}, {"TXTMoratPrdDays", "10"}})
+        Assert.Equal("15/01/2027", Field(Reg.Html, "TTDPrinRecStrtDte_TEXT"))
+        Reg.Tool("C")
+        Assert.Equal("Meena|15/01/2027", Scalar("SELECT Name || '|' || PrinRecStrtDte FROM CRT_tLoanMasterStaff WHERE LonID = @p0", "E" & Key))
     End Sub
 End Class
