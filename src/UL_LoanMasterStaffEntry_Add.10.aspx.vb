@@ -141,4 +141,18 @@ Partial Public Class UL_LoanMasterStaffEntry_Add
         End Try
     End Sub
 
+    Private Sub BTNInterestRate_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles BTNInterestRate.ServerClick
+        Try
+            Dim strTag As String = ""
+            If ToolTxt.Value = "V" Or ToolTxt.Value = "U" Or ToolTxt.Value = "H" Then strTag = "Y"
+            Dim strScript As String
+            strScript = "<script language='javascript'>var objInt=new Object(); var argobject=new Object();argobject.strtag='" & strTag & "'; argobject.str=document.getElementById('HDNIntParam').value; argobject.roi=document.getElementById('HDNROI').value; objInt=window.showModalDialog('/Includes/UL_IntParam.aspx',argobject, 'dialogHeight: 270px; dialogWidth: 600px;edge: Sunken;directories=no;center: Yes;help: no;scrollbars=no; resizable: No; status: no;toolbar=no;menubar=no;location=no; modal=yes;titlebar=no;');document.getElementById('HDNIntParam').value=objInt.str;document.getElementById('HDNROI').value=objInt.roi;document.getElementById('BTNInterestRate').focus();</script>"
+            RegisterStartupScript("InterestRate", strScript)
+        Catch ex As Exception
+            WELNONOFRW.FRW.TTErrorHandler.ExceptionManager.Publish(ex)
+            Session("TTErrMsg") = WELNONOFRW.FRW.TTErrorHandler.TTException.GetErrMsg(Err.Number, Err.Description, strlang, ex)
+            Response.Redirect("/Includes/TTErrPage.aspx")
+        End Try
+    End Sub
+
 End Class

@@ -4,6 +4,7 @@ Imports Xunit
 ' Issue 9: top scores, loan on security and staff loan master entry registers.
 Public Class LoanRegistersTests
     Private Shared ReadOnly Key As String = "K" & (DateTime.Now.Ticks Mod 10000000000L)
+    Private Const IntP As String = "<NewDataSet><IntParam><ROI>8.5</ROI><PenalROI>2</PenalROI></IntParam></NewDataSet>"
 
     ' Posts the page back as its control's change (AutoPostBack) or button click does.
     Private Shared Sub Post(Reg As Register, target As String, fields As Dictionary(Of String, String))
@@ -37,21 +38,49 @@ Public Class LoanRegistersTests
     End Sub
 
     <Fact>
-    Public Sub LoanMasterStaffEntry_NewConfirm_StoresUnauthorisedRecord()
+    Public Sub LoanMasterStaffEntry_NewConfirm_StoresRecordWithTheInterestRateDialogsValues()
         Dim Reg As New Register("maker1", "maker1", "UL_LoanMasterStaffEntry_Add.aspx")
         Assert.Contains(">Moratorium Period Days<", Reg.Html)
-        Reg.Tool("N")
-        Reg.Tool("C", New Dictionary(Of String, String) From {{"TXTLonID", Key}, {"TXTName", "Ravi"}, {"TTNLonAmt", "250000"}, {"CBOVehType", "2W"}, {"CBORecType", "SAL"}, {"MULRemarks", "a" & vbCrLf & "b"}})
+        Reg.Tool("N", New Dictionary(Of String, String) From {{"TXTLonID", Key}})
+        Post(Reg, "BTNInterestRate", New Dictionary(Of String, String))
+        Assert.Contains("showModalDialog('/Includes/UL_IntParam.aspx'", Reg.Html)
+        Reg.Tool("C", New Dictionary(Of String, String) From {{"TXTName", "Ravi"}, {"TTNLonAmt", "250000"}, {"CBOVehType", "2W"}, {"CBORecType", "SAL"}, {"HDNROI", "8.5"}, {"HDNIntParam", IntP}})
         Assert.Contains("Record " & Key & " is saved and waits for authorisation.", Reg.Message())
         Assert.Equal("U", Scalar("SELECT RecStatus FROM CRT_tLoanMasterStaff WHERE LonID = @p0", Key))
         Assert.Equal(250000.0, Scalar("SELECT LonAmt FROM CRT_tLoanMasterStaff WHERE LonID = @p0", Key))
-        Assert.Equal("2W/SAL", Scalar("SELECT VehType || '/' || RecType FROM CRT_tLoanMasterStaff WHERE LonID = @p0", Key))
+        Assert.Equal("2W/SAL/8.5", Scalar("SELECT VehType || '/' || RecType || '/' || ROI FROM CRT_tLoanMasterStaff WHERE LonID = @p0", Key))
+        Assert.Equal(IntP, Scalar("SELECT IntParam FROM CRT_tLoanMasterStaff WHERE LonID = @p0", Key))
+        Assert.Contains("id=""PenalROI""", Reg.Web.GetPage("Includes/UL_IntParam.aspx"))
+    End Sub
+
+    <Fact>
+    Public Sub LoanOfSecurity_AddressAndInterestDialogsOpenAndTheirValuesAreStoredWithTheRecord()
+        Dim Addr As String = "<NewDataSet><Address><Line1>12 Bank St</Line1><City>Kochi</City></Address></NewDataSet>"
+        Dim Reg As New Register("maker1", "maker1", "UL_LoanOfSecurity_Add.aspx")
+        Reg.Tool("N", New Dictionary(Of String, String) From {{"TXTAcctID", "A" & Key}})
+        Post(Reg, "ADDAddress", New Dictionary(Of String, String))
+        Assert.Contains("showModalDialog('/Includes/UL_Address.aspx'", Reg.Html)
+        Post(Reg, "BTNBTNInterestParameters", New Dictionary(Of String, String) From {{"HDNHDNAddress", Addr}})
+        Assert.Contains("showModalDialog('/Includes/UL_IntParam.aspx'", Reg.Html)
+        Reg.Tool("C", New Dictionary(Of String, String) From {{"HDNInterestParameters", IntP}})
+        Assert.Equal(Addr, Scalar("SELECT Address FROM CRT_tLoanOfSecurity WHERE AcctID = @p0", "A" & Key))
+        Assert.Equal(IntP, Scalar("SELECT InterestParameters FROM CRT_tLoanOfSecurity WHERE AcctID = @p0", "A" & Key))
+        ' On Modify the address button hands the stored address to its dialog again.
+        Dim Again As New Register("maker1", "maker1", "UL_LoanOfSecurity_Add.aspx")
+        Again.Tool("M", New Dictionary(Of String, String) From {{"TXTAcctID", "A" & Key}})
+        Post(Again, "ADDAddress", New Dictionary(Of String, String))
+        Assert.Contains("<City>Kochi</City>", Field(Again.Html, "HDNHDNAddress"))
     End Sub
 
     <Fact>
     Public Sub LoanMasterStaffEntry_TextChangedEventsFillTheFormFromTheBusinessLayer()
         Dim Acct As String = "LA" & Key
-        Scalar("INSERT INTO CRT_tLoanAPPMaster (RecStatus, OprtnTag, SI_No, EMP_Name, Amount_Sanctioned, Dat_Of_Sanction, LoanAccNo) VALUES ('A', 'N', @p0, 'Meena', 50000, '05/11/2026', @p0)", Acct)
+        Dim App As New Register("maker1", "maker1", "UL_LoanAppMaster_Add.aspx")
+        App.Tool("N")
+        App.Tool("C", New Dictionary(Of String, String) From {{"TXTSI_No", Acct}, {"TXTEMP_Name", "Meena"}, {"TTNAmount_Sanctioned", "50000"}, {"TTDDat_Of_Sanction", "05/11/2026"}, {"TXTLoanAccNo", Acct}})
+        Dim Chk As New Register("checker1", "checker1", "UL_LoanAppMaster_Add.aspx")
+        Chk.Tool("U", New Dictionary(Of String, String) From {{"TXTSI_No", Acct}})
+        Chk.Tool("A")
         Dim Reg As New Register("maker1", "maker1", "UL_LoanMasterStaffEntry_Add.aspx")
         Reg.Tool("N")
         Post(Reg, "TXTLonAcctNo", New Dictionary(Of String, String) From {{"TXTLonID", "E" & Key}, {"TXTLonAcctNo", Acct}})
