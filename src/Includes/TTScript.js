@@ -203,3 +203,118 @@ window.addEventListener('load', function () {
         objTB.fnChangeTBBtn(fnVal('HdnScrType'));
     }
 });
+
+/* ==== Entry grids and the modal dialog (issues 7 and 8) ================ */
+
+/* ---- entry grids (AdvanceGrid.EntryGrid) ---------------------------- */
+// A grid is <table class="grid" data-cols="name:Caption,..." data-tot="..."> whose rows are kept
+// in the hidden <id>_GrdXml as <GRID><ROW><rowid>..</rowid><name>..</name>..</ROW></GRID>.
+
+function fnGrdCols(id) {
+    var c = fnEl(id).getAttribute('data-cols').split(','), i;
+    for (i = 0; i < c.length; i++) { c[i] = c[i].split(':')[0]; }
+    return c;
+}
+
+// Draws the rows of <id>_GrdXml as rows of inputs.
+function fnGrdDraw(id) {
+    var doc = new DOMParser().parseFromString(fnVal(id + '_GrdXml') || '<GRID/>', 'text/xml'),
+        rows = doc.getElementsByTagName('ROW'), cols = fnGrdCols(id), i, j, n, v;
+    for (i = 0; i < rows.length; i++) {
+        v = [];
+        for (j = 0; j < cols.length; j++) {
+            n = rows[i].getElementsByTagName(cols[j])[0];
+            v.push(n ? n.textContent : '');
+        }
+        n = rows[i].getElementsByTagName('rowid')[0];
+        fnGrdAdd(id, v, n ? n.textContent : '');
+    }
+}
+
+// Adds a row (empty unless vals are given); the btnAddToGRD<id> buttons call it.
+function fnGrdAdd(id, vals, rowId) {
+    var t = fnEl(id), tr = t.insertRow(-1), cols = fnGrdCols(id), off = t.getAttribute('data-off') === 'y', i, inp;
+    tr.setAttribute('data-rowid', rowId || '');
+    for (i = 0; i <= cols.length; i++) {
+        inp = document.createElement('input');
+        if (i < cols.length) {
+            inp.value = vals ? vals[i] : '';
+            inp.onchange = function () { fnGrdSave(id); };
+        } else {
+            inp.type = 'button';
+            inp.value = 'Delete';
+            inp.onclick = function () { fnGrdDel(id, tr); };
+        }
+        inp.disabled = off;
+        tr.insertCell(-1).appendChild(inp);
+    }
+    fnGrdSave(id);
+}
+
+// Removes a row; a stored row's rowid is added to <id>_DelRows.
+function fnGrdDel(id, tr) {
+    var r = tr.getAttribute('data-rowid'), d = fnVal(id + '_DelRows');
+    if (r) { fnSetVal(id + '_DelRows', d ? d + ',' + r : r); }
+    tr.parentNode.removeChild(tr);
+    fnGrdSave(id);
+}
+
+// Writes the rows back to <id>_GrdXml, their count and the sums of the data-tot columns.
+function fnGrdSave(id) {
+    var t = fnEl(id), cols = fnGrdCols(id), tot = (t.getAttribute('data-tot') || '').split(','),
+        doc = document.implementation.createDocument('', 'GRID', null), sum = {}, x = '', i, j, row, inp;
+    for (i = 1; i < t.rows.length; i++) {
+        row = doc.documentElement.appendChild(doc.createElement('ROW'));
+        if (t.rows[i].getAttribute('data-rowid')) {
+            row.appendChild(doc.createElement('rowid')).textContent = t.rows[i].getAttribute('data-rowid');
+        }
+        inp = t.rows[i].getElementsByTagName('input');
+        for (j = 0; j < cols.length; j++) {
+            row.appendChild(doc.createElement(cols[j])).textContent = inp[j].value;
+            if (tot.indexOf(cols[j]) >= 0) { sum[cols[j]] = (sum[cols[j]] || 0) + (parseFloat(inp[j].value) || 0); }
+        }
+    }
+    for (j in sum) { x += '<' + j + '>' + sum[j] + '</' + j + '>'; }
+    fnSetVal(id + '_GrdXml', new XMLSerializer().serializeToString(doc));
+    fnSetVal(id + '_TotXml', '<TOTAL>' + x + '</TOTAL>');
+    fnSetVal(id + '_GridRecCnt', String(t.rows.length - 1));
+}
+
+window.addEventListener('load', function () {
+    var t = document.getElementsByTagName('table'), i;
+    for (i = 0; i < t.length; i++) {
+        if (t[i].className === 'grid') { fnGrdDraw(t[i].id); }
+    }
+});
+
+/* ---- window.showModalDialog ----------------------------------------- */
+// Browsers no longer have it. Plainest working form: the dialog opens in a frame over the page
+// and the call returns its arguments at once, so the caller writes back what was there. When the
+// dialog closes with a returnValue (fnModalClose), the script that called showModalDialog runs
+// again, and this time the call returns that value. In the frame the dialog reads its arguments
+// from parent.objModal.args.
+var objModal = { args: null, ret: null, script: '' };
+
+if (!window.showModalDialog) {
+    window.showModalDialog = function (url, args) {
+        var f;
+        if (objModal.ret) { return objModal.ret; }
+        objModal.args = args;
+        objModal.script = document.currentScript ? document.currentScript.text : '';
+        f = document.createElement('iframe');
+        f.id = 'ifrModal';
+        f.className = 'modaldlg';
+        f.src = url;
+        document.body.appendChild(f);
+        return args;
+    };
+}
+
+function fnModalClose(ret) {
+    var f = fnEl('ifrModal');
+    if (f) { f.parentNode.removeChild(f); }
+    if (ret && objModal.script) {
+        objModal.ret = ret;
+        try { (0, eval)(objModal.script); } finally { objModal.ret = null; }
+    }
+}
