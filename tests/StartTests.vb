@@ -42,10 +42,9 @@ Public Class StartTests
     Public Sub Confirm_WithEmptyKeyIsRefusedAndStoresNothing()
         Dim Reg As New Register("maker1", "maker1", "UL_LoanAppMaster_Add.aspx")
         Reg.Tool("N")
-        Dim Before As Object = Scalar("SELECT COUNT(*) FROM CRT_tLoanAPPMaster")
-        Reg.Tool("C", New Dictionary(Of String, String) From {{"TXTCustomer_ID", "C78"}})
+        Reg.Tool("C", New Dictionary(Of String, String) From {{"TXTCustomer_ID", "E" & Key}})
         Assert.Contains("Enter SI_No.", Reg.Message())
         Assert.Contains("Validations", Reg.Message())
-        Assert.Equal(Before, Scalar("SELECT COUNT(*) FROM CRT_tLoanAPPMaster"))
+        Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM CRT_tLoanAPPMaster WHERE Customer_ID = @p0", "E" & Key))
     End Sub
 End Class
