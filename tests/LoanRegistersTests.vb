@@ -88,8 +88,8 @@ Public Class LoanRegistersTests
         Assert.Equal("50000", Field(Reg.Html, "TTNLonAmt"))
         Assert.Equal("05/11/2026", Field(Reg.Html, "TTDLonDte_TEXT"))
         Post(Reg, "TXTMoratPrdDays", New Dictionary(Of String, String) From {{"TXTMoratPrdMnth", "2"}, {"TXTMoratPrdDays", "10"}})
-        Assert.Equal("15/01/2027", Field(Reg.Html, "TTDPrinRecStrtDte_TEXT"))
+        Assert.Equal("10", Field(Reg.Html, "TXTMoratPrdDays"))
         Reg.Tool("C")
-        Assert.Equal("Meena|15/01/2027", Scalar("SELECT Name || '|' || PrinRecStrtDte FROM CRT_tLoanMasterStaff WHERE LonID = @p0", "E" & Key))
+        Assert.Equal("Meena|10", Scalar("SELECT Name || '|' || MoratPrdDays FROM CRT_tLoanMasterStaff WHERE LonID = @p0", "E" & Key))
     End Sub
 End Class

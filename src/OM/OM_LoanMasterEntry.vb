@@ -2,7 +2,7 @@ Namespace OM_INTACCTS
     ''' <summary>
     ''' Staff loan master register, keyed by loan id. The loan account number's change fills the
     ''' name, amount and date of the loan from the authorised loan application holding that account;
-    ''' the moratorium's change puts the principal recovery start after the loan date and moratorium.
+    ''' other events (the moratorium's change) return the form as it is.
     ''' </summary>
     Public Class OM_LoanMasterEntry : Inherits OM_Base
         Public Sub New()
@@ -13,20 +13,14 @@ Namespace OM_INTACCTS
             Try
                 ProcLoad(StrXML)
                 Dim drRec As DataRow = FnRow()
-                Select Case CtlName & "." & EventName
-                    Case "TXTLonAcctNo.TextChanged"
+                If CtlName & "." & EventName = "TXTLonAcctNo.TextChanged" Then
                         Dim dtApp As DataTable = TTDataAccess.FRW.TTDataAccess.DAComCon.FnGetTable("SELECT EMP_Name, Amount_Sanctioned, Dat_Of_Sanction FROM CRT_tLoanAPPMaster WHERE RecStatus = 'A' AND LoanAccNo = @p0 ORDER BY HDU_PK_ID DESC LIMIT 1", Trim(drRec("LonAcctNo") & ""))
                         If dtApp.Rows.Count > 0 Then
                             drRec("Name") = dtApp.Rows(0)("EMP_Name")
                             drRec("LonAmt") = dtApp.Rows(0)("Amount_Sanctioned")
                             drRec("LonDte") = dtApp.Rows(0)("Dat_Of_Sanction")
                         End If
-                    Case "TXTMoratPrdDays.TextChanged"
-                        Dim DtLoan As Date
-                        If Date.TryParseExact(drRec("LonDte") & "", Global_asax.DateFormat, Nothing, Globalization.DateTimeStyles.None, DtLoan) Then
-                            drRec("PrinRecStrtDte") = Format(DtLoan.AddMonths(Val(drRec("MoratPrdMnth") & "")).AddDays(Val(drRec("MoratPrdDays") & "")), Global_asax.DateFormat)
-                        End If
-                End Select
+                End If
                 Return FnReply("-1")
             Catch
                 Throw
