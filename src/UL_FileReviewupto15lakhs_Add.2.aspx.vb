@@ -99,7 +99,7 @@ Partial Public Class UL_FileReviewupto15lakhs_Add
             dsFlds = Nothing
             objAudTrl = Nothing
             objSecurity = Nothing
-            ObjWELNONO = Nothing
+            ObjTHEMEPROCBS = Nothing
             objXmlMsg = Nothing
             ObjOmMgr = Nothing
             ColnEntVar = Nothing

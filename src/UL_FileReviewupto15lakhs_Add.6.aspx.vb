@@ -244,7 +244,7 @@ Partial Public Class UL_FileReviewupto15lakhs_Add
     ''' ResValue only if that node was found. StrName is placed inside a single-quoted XPath
     ''' literal.
     ''' </summary>
-    Private Function FnAsgnCaptn(ByRef xmlDoc As xml.XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
+    Private Function FnAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal strCaptn As String, ByVal StrName As String, ByVal ResValue As String) As String
         Dim strPath As String
         Dim objNList As System.Xml.XmlNodeList
         Dim objNReplace As System.Xml.XmlNode
