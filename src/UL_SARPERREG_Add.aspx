@@ -59,11 +59,11 @@
         </tr>
         <tr>
           <td class="TDNameAdd"><asp:Label id="LTXTBranch_ID" runat="server" Text="Branch ID" /></td>
-          <td class="TDValueAdd"><tt:TTtext id="TXTBranch_ID" runat="server" /> <input type="button" id="TTFTXTBranch_ID" runat="server" value="..." class="find" /> <asp:TextBox id="DTXTBranch_ID" runat="server" /></td>
+          <td class="TDValueAdd"><tt:TTtext id="TXTBranch_ID" runat="server" /> <input type="button" id="TTFTXTBranch_ID" runat="server" value="..." class="find" /> <asp:TextBox id="DTXTBranch_ID" runat="server" ReadOnly="true" /></td>
         </tr>
         <tr>
           <td class="TDNameAdd"><asp:Label id="LTXTNam_Of_Product" runat="server" Text="Name Of Product" /></td>
-          <td class="TDValueAdd"><tt:TTtext id="TXTNam_Of_Product" runat="server" /> <input type="button" id="TTFTXTNam_Of_Product" runat="server" value="..." class="find" /> <asp:TextBox id="DTXTNam_Of_Product" runat="server" /></td>
+          <td class="TDValueAdd"><tt:TTtext id="TXTNam_Of_Product" runat="server" /> <input type="button" id="TTFTXTNam_Of_Product" runat="server" value="..." class="find" /> <asp:TextBox id="DTXTNam_Of_Product" runat="server" ReadOnly="true" /></td>
         </tr>
         <tr>
           <td class="TDNameAdd"><asp:Label id="LTXTAccNo" runat="server" Text="Account No" /></td>

@@ -122,4 +122,17 @@ Public Class WaiverPermissionTests
         Assert.Equal("Personal loan", Field(Reg.Html, "DTXTProduct_Name"))
         Assert.False(Disabled(Reg.Html, "DTXTProduct_Name"))
     End Sub
+
+    <Fact>
+    Public Sub ViewPages_ShowFreeTextAsTyped()
+        Dim Text As String = "a < b & ""c"" 'd'"
+        Dim Key As String = "SW" & Run
+        Confirmed(SPR, Key, "MULOriginalFile", Text)
+        Approved(SPR, Key)
+        ViewHandsOff(SPR, Key, "TXTOriginalFile", Text)
+        Key = "PW2" & Run
+        Confirmed(PWR, Key, "MULRemarks", Text)
+        Approved(PWR, Key)
+        ViewHandsOff(PWR, Key, "TXTRemarks", Text)
+    End Sub
 End Class
