@@ -159,7 +159,7 @@ Partial Public Class UL_LoanAppMaster_View
             CType(TXTEUCReceivedOn, TextBox).Text = FnChkDBNull(drTbl("EUCReceivedOn"), "String")
             CType(TXTDat_Of_RemainderBCS, TextBox).Text = FnChkDBNull(drTbl("Dat_Of_RemainderBCS"), "String")
             CType(TXTDat_Of_RemainderEUC, TextBox).Text = FnChkDBNull(drTbl("Dat_Of_RemainderEUC"), "String")
-            CType(TXTRemarks, TextBox).Text = FnChkDBNull(drTbl("Remarks"), "String")
+            CType(TXTRemarks, TextBox).Text = New WELNONOFRW.FRW.TTDeveloper.Encoder().Decode(FnChkDBNull(drTbl("Remarks"), "String"))
 
             drTbl = Nothing
 

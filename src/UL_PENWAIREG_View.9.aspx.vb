@@ -106,7 +106,7 @@ Partial Public Class UL_PENWAIREG_View
                 CType(TXTDat_Of_Sanction, TextBox).Text = FnChkDBNull(.Item("Dat_Of_Sanction"), "String")
                 CType(TXTTot_Amt_Collected, TextBox).Text = FnChkDBNull(.Item("Tot_Amt_Collected"), "String")
                 CType(TXTDat_Of_Collection, TextBox).Text = FnChkDBNull(.Item("Dat_Of_Collection"), "String")
-                CType(TXTRemarks, TextBox).Text = HttpUtility.HtmlDecode(FnChkDBNull(.Item("Remarks"), "String"))
+                CType(TXTRemarks, TextBox).Text = New WELNONOFRW.FRW.TTDeveloper.Encoder().Decode(FnChkDBNull(.Item("Remarks"), "String"))
             End With
 
             If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 _

@@ -103,8 +103,8 @@ Partial Class UL_SARPERREG_View
                 CType(TXTDat_Of_ForClosure, TextBox).Text = CType(FnChkDBNull(.Item("Dat_Of_ForClosure"), "String"), String)
                 CType(TXTDat_Of_Ho_Per, TextBox).Text = CType(FnChkDBNull(.Item("Dat_Of_Ho_Per"), "String"), String)
                 CType(TXTDat_Of_Handle_LAD, TextBox).Text = CType(FnChkDBNull(.Item("Dat_Of_Handle_LAD"), "String"), String)
-                CType(TXTOriginalFile, TextBox).Text = HttpUtility.HtmlDecode(CType(FnChkDBNull(.Item("OriginalFile"), "String"), String))
-                CType(TXTRemarks, TextBox).Text = HttpUtility.HtmlDecode(CType(FnChkDBNull(.Item("Remarks"), "String"), String))
+                CType(TXTOriginalFile, TextBox).Text = New WELNONOFRW.FRW.TTDeveloper.Encoder().Decode(CType(FnChkDBNull(.Item("OriginalFile"), "String"), String))
+                CType(TXTRemarks, TextBox).Text = New WELNONOFRW.FRW.TTDeveloper.Encoder().Decode(CType(FnChkDBNull(.Item("Remarks"), "String"), String))
             End With
 
             If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
