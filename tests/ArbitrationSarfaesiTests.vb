@@ -107,4 +107,55 @@ Public Class ArbitrationSarfaesiTests
         Assert.Matches("<option selected=""selected"" value=""DRT"">", Chk.Html)
         Assert.Contains("<name>Sita</name>", Field(Chk.Html, "GRDMortgagor_GrdXml"))
     End Sub
+
+    <Fact>
+    Public Sub BothRegisters_ApproveRejectModifyHistoryViewPrintGetItDeleteAndDraft()
+        RegisterWalk.Walk("UL_Arbitration_Add.aspx", "CRT_tArbitration", F("TXTopno", "W" & Run), "TXTborrowername", "arb|W" & Run)
+        RegisterWalk.Walk("UL_SARFAESI_Add.aspx", "CRT_tSARFAESI", F("TXTBrID", "001", "TXTPrdID", "P1", "TXTAcctID", "AW" & Run, "TXTOpNo", "W" & Run), "TXTBroName", "sfi|001|P1|AW" & Run & "|W" & Run)
+    End Sub
 End Class
+
+' The rest of the life cycle that issues 7-9 ask of a register, walked as a person does (also used by
+' FileReviewTests and LoanRegistersTests): the checker approves and rejects, Modify brings the record
+' back, History shows the old version, View is read-only, Print and GetIt find it, a Delete is approved,
+' a draft comes back by Get draft. keys: the key fields, the last named TXT + the table's key column;
+' fld: an input the maker fills; getIt: what a person types in the GetIt box.
+Friend Module RegisterWalk
+    Friend Sub Walk(page As String, tbl As String, keys As Dictionary(Of String, String), fld As String, getIt As String)
+        Dim Col As String = keys.Keys.Last().Substring(3), Key As String = keys.Values.Last()
+        Open(page, "maker1", "N", keys).Tool("C", New Dictionary(Of String, String) From {{fld, "one"}})
+        Open(page, "checker1", "U", keys).Tool("A")
+        Dim Reg As Register = Open(page, "maker1", "M", keys)
+        Assert.Equal("one", Field(Reg.Html, fld))
+        Reg.Tool("C", New Dictionary(Of String, String) From {{fld, "two"}})
+        Open(page, "checker1", "U", keys).Tool("R")
+        Open(page, "maker1", "M", keys).Tool("C", New Dictionary(Of String, String) From {{fld, "two"}})
+        Open(page, "checker1", "U", keys).Tool("A")
+        Assert.Equal("one", Field(Open(page, "maker1", "H", keys).Html, fld))
+        Reg = Open(page, "maker1", "V", keys)
+        Assert.Equal("two", Field(Reg.Html, fld))
+        Assert.Matches("<input[^>]*name=""" & fld & """[^>]*disabled", Reg.Html)
+        Reg = Open(page, "maker1", "P", keys)
+        Assert.Contains(">two<", Reg.Web.GetPage(Regex.Match(Reg.Html, "window\.open\('([^']*)'").Groups(1).Value))
+        Reg = New Register("maker1", "maker1", page)
+        Assert.Equal("two", Field(Reg.Post("btnGetIt", New Dictionary(Of String, String) From {{"txtGetIt", getIt}}), fld))
+        Assert.Contains("Deletion of record", Open(page, "maker1", "D", keys).Message())
+        Open(page, "checker1", "U", keys).Tool("A")
+        Dim Versions As String = "SELECT string_agg(RecStatus || OprtnTag, ',' ORDER BY HDU_PK_ID) FROM " & tbl & " WHERE " & Col & " = @p0"
+        Assert.Equal("HN,RM,HM,HD", Scalar(Versions, Key))
+        keys = New Dictionary(Of String, String)(keys)
+        keys(keys.Keys.Last()) = Key & "F"
+        Open(page, "maker1", "N", keys).Tool("F", New Dictionary(Of String, String) From {{fld, "drafted"}})
+        Reg = Open(page, "maker1", "G", keys)
+        Assert.Equal("drafted", Field(Reg.Html, fld))
+        Reg.Tool("C")
+        Assert.Equal("UN", Scalar(Versions, Key & "F"))
+    End Sub
+
+    ' The register opened from the menu by user, with the key fields typed before toolbar button letter.
+    Private Function Open(page As String, user As String, letter As String, keys As Dictionary(Of String, String)) As Register
+        Dim Reg As New Register(user, user, page)
+        Reg.Tool(letter, keys)
+        Return Reg
+    End Function
+End Module

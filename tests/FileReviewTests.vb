@@ -58,4 +58,10 @@ Public Class FileReviewTests
             Assert.Equal("Kept", Field(Reg.Html, "TXTNameOfTheParty"))
         Next
     End Sub
+
+    <Fact>
+    Public Sub BothRegisters_ApproveRejectModifyHistoryViewPrintGetItDeleteAndDraft()
+        RegisterWalk.Walk("UL_FileReviewAbove15lakhs_Add.aspx", "CRT_tFileReviewAbove15lakhs", F("TXTSlNo", "WA" & Run), "TXTNameOfTheParty", "fra|WA" & Run)
+        RegisterWalk.Walk("UL_FileReviewupto15lakhs_Add.aspx", "CRT_tFileReviewupto15lakhs", F("TXTSlNo", "WU" & Run), "TXTNameOfTheParty", "fru|WU" & Run)
+    End Sub
 End Class

@@ -92,4 +92,13 @@ Public Class LoanRegistersTests
         Reg.Tool("C")
         Assert.Equal("Meena|10", Scalar("SELECT Name || '|' || MoratPrdDays FROM CRT_tLoanMasterStaff WHERE LonID = @p0", "E" & Key))
     End Sub
+
+    <Fact>
+    Public Sub EachRegister_ApproveRejectModifyHistoryViewPrintGetItDeleteAndDraft()
+        For Each R As String() In {({"UL_TopScores_Add.aspx", "CRT_tTopScores", "TXTSlNo", "TXTStudName", "tops"}),
+                                   ({"UL_LoanOfSecurity_Add.aspx", "CRT_tLoanOfSecurity", "TXTAcctID", "TXTLODNo", "los"}),
+                                   ({"UL_LoanMasterStaffEntry_Add.aspx", "CRT_tLoanMasterStaff", "TXTLonID", "TXTName", "lmse"})}
+            RegisterWalk.Walk(R(0), R(1), New Dictionary(Of String, String) From {{R(2), "W" & Key}}, R(3), R(4) & "|W" & Key)
+        Next
+    End Sub
 End Class
