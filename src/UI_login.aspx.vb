@@ -14,6 +14,11 @@ Public Class UI_login
     Protected WithEvents LBLMsg As Label
     Dim objTdll As New StrManip
 
+    ''' <summary>Opening the sign-in page, where every Sign out leads, ends the session.</summary>
+    Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        If Not IsPostBack Then Session.Abandon()
+    End Sub
+
     Private Sub BtnLogin_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnLogin.Click
         Try
             Dim dtUsr As DataTable

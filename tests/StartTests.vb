@@ -47,4 +47,30 @@ Public Class StartTests
         Assert.Contains("Validations", Reg.Message())
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM CRT_tLoanAPPMaster WHERE Customer_ID = @p0", "E" & Key))
     End Sub
+
+    ' Issue 13: Sign out from a register ends the session; a register reopened from the home menu after View starts idle.
+    <Fact>
+    Public Sub SignOutFromRegister_HomeMenuAndRegisterSendToSignIn()
+        Dim Reg As New Register("maker1", "maker1", "UL_LoanAppMaster_Add.aspx")
+        Assert.Contains("onclick=""FnLinkUp(&#39;/UI_login.aspx&#39;);""", Reg.Html)
+        Reg.Web.GetPage("UI_login.aspx")
+        Reg.Web.GetPage("UI_Home.aspx")
+        Assert.StartsWith("UI_login.aspx", Reg.Web.LastUrl)
+        Assert.Contains("<SCRIPT language='javascript'>FnLinkUp('/UI_login.aspx')", Reg.Web.GetPage(Reg.Path))
+    End Sub
+
+    <Fact>
+    Public Sub ViewThenHome_RegisterOpenedFromMenuIsIdle()
+        Dim Reg As New Register("maker1", "maker1", "UL_LoanAppMaster_Add.aspx")
+        Reg.Tool("N", New Dictionary(Of String, String) From {{"TXTSI_No", "H" & Key}})
+        Reg.Tool("C")
+        Reg.Tool("Z")
+        Reg.Tool("V", New Dictionary(Of String, String) From {{"TXTSI_No", "H" & Key}})
+        Assert.StartsWith("UL_LoanAppMaster_View.aspx", Reg.Path)
+        Assert.Contains("FnLinkUp('/UI_Home.aspx')", Reg.Post("BtnClose", New Dictionary(Of String, String)))
+        Reg.Html = Reg.Web.GetPage("UI_Home.aspx")
+        Reg.Html = Reg.Web.GetPage(Reg.Path.Replace("_View", "_Add"))
+        Assert.Equal("", Field(Reg.Html, "TXTSI_No"))
+        Assert.Equal("", Field(Reg.Html, "ToolTxt"))
+    End Sub
 End Class
