@@ -224,7 +224,7 @@ Public Class OM_AcctTransaction1
                             End If
 
                         Next
-                        TotCtrlDtls = TotCtrlDtls.Remove(TotCtrlDtls.Length - 1, 1)
+                        If TotCtrlDtls <> "" Then TotCtrlDtls = TotCtrlDtls.Remove(TotCtrlDtls.Length - 1, 1)
                         DynCtrlXml = "<table id='" & ScrnID & "_CtrlTable' class='THeading' width='100%' border='0'>" & vbCrLf & DynCtrlXml & vbCrLf & "</table>"
                         Dim ColumnStr As String = objBnsOptns.Fn_BuildClmStr(dsFlds.Tables("TBLCONTROL").Rows(0)("BusnColumns")) & ColDtls
                         ColumnStr = "Option:100px:Left:HeadName," & ColumnStr & "TxnAmount:200px:Right:TxnAmount"
@@ -315,7 +315,7 @@ Public Class OM_AcctTransaction1
                 End If
             End If
             XMLString = objXMLMsg.FuncSetXMLString(ColnEntVar, dsFlds, strerrmsg)
-            FnSetlmntOptn = "-1"
+            If FnSetlmntOptn <> "0" Then FnSetlmntOptn = "-1"
             FnSetlmntOptn = XMLString & "<ErrStatus>" & FnSetlmntOptn & "</ErrStatus>"
         Catch ex As Exception
             FnSetlmntOptn = "<CatchMsg>" & ex.Message & "</CatchMsg>"
@@ -490,11 +490,11 @@ Public Class OM_AcctTransaction1
                     For i1 As Integer = 0 To DsDtls.Tables(0).Rows.Count() - 1
                         DtlCtrlName = DsDtls.Tables(0).Rows(i1)("GLHeadName")
                         CtrlLblName = DtlCtrlName.Replace("_", " ")
-                        If evLangCode <> "en-us" Then
+                        If evLangCode <> "en-US" Then
                             DtlAcroName = objTdll.FNReadResource(strOprID & "_" & DtlCtrlName, evLangCode, "CAPTION")
                         End If
                         If DsDtls.Tables(0).Rows(i1)("WaiveAllowed") = "N" Then
-                            If evLangCode <> "en-us" Then
+                            If evLangCode <> "en-US" Then
                                 DynCtrlXml = DynCtrlXml & "<tr id='" & ScrnID & "_TR" & CStr(i1) & "'>" & vbCrLf & _
                                                     "<td class = 'TDNameAdd' width='20%' >" & "<span id='" & ScrnID & "_LBL" & DtlCtrlName & "' class='mandatorylabel'>" & DtlAcroName & "</span></td>" & vbCrLf & _
                                                     "<td  class = 'TDValueAdd' width='80%'>" & "<input name='" & ScrnID & ":TXT" & DtlCtrlName & "' type='text' ReadOnly=True  " & "maxlength='15' id='" & ScrnID & "_TXT" & DtlCtrlName & "' class='textfocusout' onfocus='fnOnFocusTTBsn(this,event);' " & "onblur=""fnOnLostFocus(this,'F',event);"" onkeypress=""fnNumkeypress(this,2,1,1000000000000,'Y',event);"" " & "onpropertychange=""fnNumonly(this,'N',event);"" /></td>" & vbCrLf & _
@@ -506,7 +506,7 @@ Public Class OM_AcctTransaction1
                                                     "</tr>" & vbCrLf
                             End If
                         Else
-                            If evLangCode <> "en-us" Then
+                            If evLangCode <> "en-US" Then
                                 DynCtrlXml = DynCtrlXml & "<tr id='" & ScrnID & "_TR" & CStr(i1) & "'>" & vbCrLf & _
                                                     "<td class = 'TDNameAdd' width='20%' >" & "<span id='" & ScrnID & "_LBL" & DtlCtrlName & "' class='mandatorylabel'>" & DtlAcroName & "</span></td>" & vbCrLf & _
                                                     "<td  class = 'TDValueAdd' width='80%'>" & "<input name='" & ScrnID & ":TXT" & DtlCtrlName & "' type='text' " & "maxlength='15' id='" & ScrnID & "_TXT" & DtlCtrlName & "' class='textfocusout' onfocus='fnOnFocusTTBsn(this,event);' " & "onblur=""fnOnLostFocus(this,'F',event);"" onkeypress=""fnNumkeypress(this,2,1,1000000000000,'Y',event);"" " & "onpropertychange=""fnNumonly(this,'N',event);"" /></td>" & vbCrLf & _
@@ -526,7 +526,7 @@ Public Class OM_AcctTransaction1
                             DynCtrlXmltot = DynCtrlXmltot & ScrnID & "_TXT" & DtlCtrlName & "." & DtlCtrlName & ":"
                         End If
                     Next
-                    TotCtrlDtls = TotCtrlDtls.Remove(TotCtrlDtls.Length - 1, 1)
+                    If TotCtrlDtls <> "" Then TotCtrlDtls = TotCtrlDtls.Remove(TotCtrlDtls.Length - 1, 1)
                     DynCtrlXml = "<table id='" & ScrnID & "_CtrlTable' class='THeading' width='100%' border='0'>" & vbCrLf & DynCtrlXml & vbCrLf & "</table>"
                     ColumnStr = objBnsOptns.Fn_BuildClmStr(dsFlds.Tables("TBLCONTROL").Rows(0)("BusnColumns")) & ColDtls
                     ColumnStr = "Option:100px:Left:HeadName," & ColumnStr & "TxnAmount:200px:Right:TxnAmount"
