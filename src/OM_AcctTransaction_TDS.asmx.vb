@@ -173,6 +173,9 @@ Public Class OM_AcctTransaction_TDS
                         For i = 0 To dsGetOptn.Tables(0).Rows.Count - 1
                             OptnID = dsGetOptn.Tables(0).Rows(i).Item("GLHeadName")
                             AmtDetails = OptnID.Replace("_", " ")
+                            If Not ((OptLang = "en-US")) Then
+                                OptDeCaption = objTdll.FNReadResource(OprId & "_" & OptnID, OptLang, "CAPTION")
+                            End If
 
                             If dsGetOptn.Tables(0).Rows(i).Item("WaiveAllowed") = "N" Then
                                 If Not ((OptLang = "en-US")) Then
@@ -206,7 +209,7 @@ Public Class OM_AcctTransaction_TDS
 
                         Next
 
-                        TotCtrlIds = TotCtrlIds.Remove(TotCtrlIds.Length - 1, 1)
+                        If TotCtrlIds <> "" Then TotCtrlIds = TotCtrlIds.Remove(TotCtrlIds.Length - 1, 1)
                         SLBody = "<table id='" & FldsDbTable & "_CtrlTable' class='THeading' width='100%' border='0'>" & vbCrLf & SLBody & vbCrLf & "</table>"
 
                         SqlWClause = objTTBaseOptions.Fn_BuildClmStr(dsFlds.Tables("TBLCONTROL").Rows(0)("BusnColumns")) & TransbusnColms
@@ -308,7 +311,7 @@ Public Class OM_AcctTransaction_TDS
 
             End If
             XMLString = objXMLMsg.FuncSetXMLString(ColnEntVar, dsFlds, strerrmsg)
-            FnSetlmntOptn = XMLString & "<ErrStatus>" & "-1" & "</ErrStatus>"
+            FnSetlmntOptn = XMLString & "<ErrStatus>" & IIf(FnSetlmntOptn = "0", "0", "-1") & "</ErrStatus>"
 
         Catch Ex As Exception
             FnSetlmntOptn = "<CatchMsg>" & Ex.Message & "</CatchMsg>"
@@ -544,7 +547,7 @@ Public Class OM_AcctTransaction_TDS
 
                     Next
 
-                    TotCtrlIds = TotCtrlIds.Remove(TotCtrlIds.Length - 1, 1)
+                    If TotCtrlIds <> "" Then TotCtrlIds = TotCtrlIds.Remove(TotCtrlIds.Length - 1, 1)
                     SLBody = "<table id='" & FldsDbTable & "_CtrlTable' class='THeading' width='100%' border='0'>" & vbCrLf & SLBody & vbCrLf & "</table>"
 
                     SqlWClause = objBase.Fn_BuildClmStr(dsFlds.Tables("TBLCONTROL").Rows(0)("BusnColumns")) & TransbusnColms

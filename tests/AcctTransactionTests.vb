@@ -111,6 +111,7 @@ Public Class AcctTransactionTests
             Assert.Equal("TTBIntAcctTxn_TXTInterest,TTBIntAcctTxn_TXTTDS_Amount", Item(Reply, "BOTotXML"))
             Assert.Equal("<GRID ID=""TTBIntAcctTxn_GrdTrans"" XMLID=""#TTBIntAcctTxn_HdnGrdTrans""><COL CAPTION=""Option"" WIDTH=""100px"" ALIGN=""Left"" FIELD=""HeadName"" /><COL CAPTION=""AcctID"" WIDTH=""100px"" ALIGN=""Left"" FIELD=""AcctID"" /><COL CAPTION=""Interest"" WIDTH=""200px"" ALIGN=""Right"" FIELD=""Interest"" /><COL CAPTION=""TDS Amount"" WIDTH=""200px"" ALIGN=""Right"" FIELD=""TDS_Amount"" /><COL CAPTION=""TxnAmount"" WIDTH=""200px"" ALIGN=""Right"" FIELD=""TxnAmount"" /></GRID>", Item(Reply, "BOGrdCols"))
             Assert.Matches("id='TTBIntAcctTxn_TXTTDS_Amount'[^>]*ReadOnly|ReadOnly[^>]*id='TTBIntAcctTxn_TXTTDS_Amount'", Item(Reply, "BODynCtrlXML"))
+            Assert.Contains("class='mandatorylabel'>TDS amount</span>", Item(Reply, "BODynCtrlXML"))
             Assert.Equal("TTBIntAcctTxn_TXTTxnAmount.TxnAmount:TTBIntAcctTxn_TXTInterest.Interest:TTBIntAcctTxn_TXTTDS_Amount.TDS_Amount:", Item(Reply, "BODynXML"))
         Next
     End Sub
@@ -196,7 +197,7 @@ Public Class AcctTransactionTests
     Public Sub SetlmntOptn_UnknownOptionGivesTheVald014Message()
         For Each Svc As String In Services
             Dim Reply As String = Post(SignIn("MAKER1"), Svc, "FnSetlmntOptn", "XMLString", Msg("MAKER1", "N", "x", "2001", "ITDS"), "SetlmntID", "NOPE")
-            Assert.Equal("-1", Status(Reply))
+            Assert.Equal("0", Status(Reply))
             Assert.Contains("<MSG CODE=""Vald014"">The settlement option is not known.</MSG>", Reply)
             Assert.Equal("", Item(Reply, "SetlmntName"))
         Next
