@@ -120,15 +120,15 @@ Partial Public Class UL_Arbitration_Add
             'To Get the Dataset with the values
             objDsMnuStrct = New DataSet
             objDsMnuStrct = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If objDsMnuStrct.Tables.Count > 0 Then
+            If objDsMnuStrct.Tables.Count > 0 AndAlso objDsMnuStrct.Tables(0).Rows.Count > 0 Then
                 Dim dr As DataRow = objDsMnuStrct.Tables(0).Rows(0)
                 pagedetl = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId").Trim, "String") & "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId").Trim, "String") & "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath").Trim, "String") & "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("AccessRights").Trim, "String")
-                Link = FnChkDBNull(dr("link").Trim, "String")
-                StrMenuType = FnChkDBNull(dr("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId"), "String").Trim & "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId"), "String").Trim & "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath"), "String").Trim & "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("AccessRights"), "String").Trim
+                Link = FnChkDBNull(dr("link"), "String").Trim
+                StrMenuType = FnChkDBNull(dr("MnuType"), "String").Trim
                 'if it is a mapped menu then link=Menupath and the mnutype is "M"
                 'it means that there is no link for the mapped menu.
                 'Further the link of the mapped menu is fetched and based on it the link is loaded.
@@ -164,18 +164,18 @@ Partial Public Class UL_Arbitration_Add
             'To Get the Dataset with the values
             objDsMnuStrct = New DataSet
             objDsMnuStrct = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If objDsMnuStrct.Tables.Count > 0 Then
+            If objDsMnuStrct.Tables.Count > 0 AndAlso objDsMnuStrct.Tables(0).Rows.Count > 0 Then
                 Dim dr As DataRow = objDsMnuStrct.Tables(0).Rows(0)
                 pagedetl = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId").Trim, "String") & "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId").Trim, "String") & "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath").Trim, "String") & "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("AccessRights").Trim, "String")
-                Link = FnChkDBNull(dr("link").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId"), "String").Trim & "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId"), "String").Trim & "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath"), "String").Trim & "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("AccessRights"), "String").Trim
+                Link = FnChkDBNull(dr("link"), "String").Trim
                 'if it is a mapped menu then link=Menupath and the mnutype is "M"
                 'it means that there is no link for the mapped menu.
                 'Further the link of the mapped menu is fetched and based on it the link is loaded.
-                StrMenuType = FnChkDBNull(dr("MnuType").Trim, "String")
+                StrMenuType = FnChkDBNull(dr("MnuType"), "String").Trim
                 'If it is the base menu then along with the link id the accessright level is passed.
                 If StrMenuType = "M" Then
                     FileLocn = Link
