@@ -233,7 +233,7 @@ Partial Public Class UL_Arbitration_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 Call FnRetriveFromDs()
             Else
-                Dim StrScr As String = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrDefMsgBtnType & "', 'Alert',true,'" & StrDefMsgBtnFcs & "','" & StrDefMsgBtnEvnt & "','" & StrRtnMsgEvent & "');"
+                Dim StrScr As String = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrDefMsgBtnType & "', 'Alert',true,'" & StrDefMsgBtnFcs & "','" & StrDefMsgBtnEvnt & "','" & StrRtnMsgEvent & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
                     Dim StrScrType As String
                     If ViewState("ScrType") <> Nothing Then
