@@ -295,9 +295,9 @@ Partial Public Class UL_Arbitration_Add
                     If strArrVal(intCount) <> "" Then
                         Dim strArrValTemp(2) As String
                         ' The declared size is discarded by this assignment. An entry without "|"
-                        ' has no index 1 and throws, and text after a second "|" is dropped.
+                        ' is skipped, and text after a second "|" is dropped.
                         strArrValTemp = FnSplit(strArrVal(intCount), "|")
-                        If strArrValTemp(0) <> "" Then
+                        If strArrValTemp(0) <> "" AndAlso strArrValTemp.Length > 1 Then
                             Session(strArrValTemp(0)) = strArrValTemp(1)
                         End If
                     End If
@@ -414,7 +414,7 @@ Partial Public Class UL_Arbitration_Add
                 End Select
             Next
 
-            If strArry.Length > 1 Then
+            If strArry.Length > 2 Then
                 WorkField = strArry(2)
                 Select Case WorkField
                     ' "C" is kept in ToolTxt but the toolbar is driven as "M".
@@ -429,7 +429,7 @@ Partial Public Class UL_Arbitration_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With a single part, "Z" is stored but FnToolbarActions is not called.
+                ' With fewer than three parts, "Z" is stored but FnToolbarActions is not called.
                 ToolTxt.Value = "Z"
             End If
 
