@@ -145,15 +145,15 @@ Partial Public Class UL_BDPSANC_Add
         Try
             dsMenu = New DataSet
             dsMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
-            If dsMenu.Tables.Count > 0 Then
+            If dsMenu.Tables.Count > 0 AndAlso dsMenu.Tables(0).Rows.Count > 0 Then
                 With dsMenu.Tables(0).Rows(0)
                     StrTmpFunc = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim(), "String")
-                    LinkUrl = FnChkDBNull(.Item("link").Trim(), "String")
-                    MnuType = FnChkDBNull(.Item("MnuType").Trim(), "String")
+                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId"), "String").Trim() + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim() + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim() + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim()
+                    LinkUrl = FnChkDBNull(.Item("link"), "String").Trim()
+                    MnuType = FnChkDBNull(.Item("MnuType"), "String").Trim()
                     If MnuType = "M" Then
                         OpenUrl = LinkUrl
                     Else
@@ -179,15 +179,15 @@ Partial Public Class UL_BDPSANC_Add
         Try
             dsMenu = New DataSet
             dsMenu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
-            If dsMenu.Tables.Count > 0 Then
+            If dsMenu.Tables.Count > 0 AndAlso dsMenu.Tables(0).Rows.Count > 0 Then
                 With dsMenu.Tables(0).Rows(0)
                     StrTmpFunc = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim(), "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim(), "String")
-                    LinkUrl = FnChkDBNull(.Item("link").Trim(), "String")
-                    MnuType = FnChkDBNull(.Item("MnuType").Trim(), "String")
+                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId"), "String").Trim() + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim() + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim() + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim()
+                    LinkUrl = FnChkDBNull(.Item("link"), "String").Trim()
+                    MnuType = FnChkDBNull(.Item("MnuType"), "String").Trim()
                     If MnuType = "M" Then
                         OpenUrl = LinkUrl
                     Else
