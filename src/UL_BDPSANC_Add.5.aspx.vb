@@ -289,7 +289,7 @@ Partial Public Class UL_BDPSANC_Add
         Dim xmlNodLst As XmlNodeList
         Dim xmlNod As XmlNode
         Dim QryStr As String
-        Dim strPgCtlName As String
+        Dim strPgCtlName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             For intDViewCnt = 0 To DView.Count - 1
                 QryStr = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(intDViewCnt).Item("Name"), strPgCtlName.Length + 2) & "']/PageCtlName"
