@@ -239,7 +239,7 @@ Partial Public Class UL_BDPSANC_Add
                         ' array. Anything after a second "|" is dropped.
                         Dim StrArrTemp(2) As String
                         StrArrTemp = FnSplit(StrArrSessVarValues(i), "|")
-                        If StrArrTemp(0) <> "" Then
+                        If StrArrTemp(0) <> "" AndAlso StrArrTemp.Length > 1 Then
                             Session(StrArrTemp(0)) = StrArrTemp(1)
                         End If
                     End If
@@ -311,7 +311,7 @@ Partial Public Class UL_BDPSANC_Add
                         CType(TXTSI_No, TextBox).Text = Strtemp2(3).ToString
                 End Select
             Next
-            If Strtemp2.Length > 1 Then
+            If Strtemp2.Length > 2 Then
                 Select Case Strtemp2(2)
                     ' Action "C" is kept in ToolTxt, but the toolbar is run as "M". An empty
                     ' action becomes "Z".
@@ -327,7 +327,7 @@ Partial Public Class UL_BDPSANC_Add
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With one element or none, ToolTxt is set to "Z" but no toolbar action runs.
+                ' With two elements or fewer, ToolTxt is set to "Z" but no toolbar action runs.
                 ToolTxt.Value = "Z"
 
             End If
