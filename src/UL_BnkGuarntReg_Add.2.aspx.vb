@@ -291,15 +291,15 @@ Partial Public Class UL_BnkGuarntReg_Add
         Try
             ds = New DataSet
             ds = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If ds.Tables.Count > 0 Then
+            If ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
                 StrRowData = ds.Tables(0).Rows(0)
                 PrvMnuID = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(StrRowData("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("AccessRights").Trim, "String")
-                Strlink = FnChkDBNull(StrRowData("link").Trim, "String")
-                Strmnutype = FnChkDBNull(StrRowData("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(StrRowData("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("AccessRights"), "String").Trim
+                Strlink = FnChkDBNull(StrRowData("link"), "String").Trim
+                Strmnutype = FnChkDBNull(StrRowData("MnuType"), "String").Trim
                 If Strmnutype = "M" Then
                     strMenuPath = Strlink
                 Else
@@ -325,15 +325,15 @@ Partial Public Class UL_BnkGuarntReg_Add
         Try
             ds = New DataSet
             ds = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If ds.Tables.Count > 0 Then
+            If ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
                 StrRowData = ds.Tables(0).Rows(0)
                 PrvMnuID = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(StrRowData("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("AccessRights").Trim, "String")
-                Strlink = FnChkDBNull(StrRowData("link").Trim, "String")
-                Strmnutype = FnChkDBNull(StrRowData("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(StrRowData("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("AccessRights"), "String").Trim
+                Strlink = FnChkDBNull(StrRowData("link"), "String").Trim
+                Strmnutype = FnChkDBNull(StrRowData("MnuType"), "String").Trim
                 If Strmnutype = "M" Then
                     strMenuPath = Strlink
                 Else
