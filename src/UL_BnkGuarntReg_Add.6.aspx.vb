@@ -287,7 +287,7 @@ Partial Public Class UL_BnkGuarntReg_Add
                 Exit Function
             End If
 
-            RootScript = "<SCRIPT language='javascript'>FnDispMsg('" + StrRtnErrMsg + "','','','" + BtnYesSetting + "', 'Alert',true,'" + BtnNoSetting + "','" + BtnOkSetting + "','" + msg1 + "');"
+            RootScript = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + BtnYesSetting + "', 'Alert',true,'" + BtnNoSetting + "','" + BtnOkSetting + "','" + HttpUtility.JavaScriptStringEncode(msg1) + "');"
 
 
             'For Enabling The Toolbar
