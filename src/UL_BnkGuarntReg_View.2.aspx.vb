@@ -253,15 +253,15 @@ Partial Class UL_BnkGuarntReg_View
         Try
             DsUpNav = New DataSet
             DsUpNav = ObjOmMgr.FnGetUpMenuDetl((FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If DsUpNav.Tables.Count > 0 Then
+            If DsUpNav.Tables.Count > 0 AndAlso DsUpNav.Tables(0).Rows.Count > 0 Then
                 DrwUpNav = DsUpNav.Tables(0).Rows(0)
                 Dim strTemp As String = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(DrwUpNav("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrwUpNav("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrwUpNav("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrwUpNav("AccessRights").Trim, "String")
-                StrLinkFld = FnChkDBNull(DrwUpNav("link").Trim, "String")
-                StrMnuTyp = FnChkDBNull(DrwUpNav("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(DrwUpNav("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrwUpNav("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrwUpNav("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrwUpNav("AccessRights"), "String").Trim
+                StrLinkFld = FnChkDBNull(DrwUpNav("link"), "String").Trim
+                StrMnuTyp = FnChkDBNull(DrwUpNav("MnuType"), "String").Trim
                 If StrMnuTyp = "M" Then
                     StrUpMenuPath = StrLinkFld
                 Else
@@ -287,15 +287,15 @@ Partial Class UL_BnkGuarntReg_View
         Try
             DsUpNav = New DataSet
             DsUpNav = ObjOmMgr.FnGetTopMenuDetl((FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If DsUpNav.Tables.Count > 0 Then
+            If DsUpNav.Tables.Count > 0 AndAlso DsUpNav.Tables(0).Rows.Count > 0 Then
                 DrwUpNav = DsUpNav.Tables(0).Rows(0)
                 Dim strTemp As String = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(DrwUpNav("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrwUpNav("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrwUpNav("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrwUpNav("AccessRights").Trim, "String")
-                StrLinkFld = FnChkDBNull(DrwUpNav("link").Trim, "String")
-                StrMnuTyp = FnChkDBNull(DrwUpNav("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(DrwUpNav("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrwUpNav("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrwUpNav("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrwUpNav("AccessRights"), "String").Trim
+                StrLinkFld = FnChkDBNull(DrwUpNav("link"), "String").Trim
+                StrMnuTyp = FnChkDBNull(DrwUpNav("MnuType"), "String").Trim
                 If StrMnuTyp = "M" Then
                     StrUpMenuPath = StrLinkFld
                 Else
