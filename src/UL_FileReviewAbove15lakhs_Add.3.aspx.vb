@@ -132,16 +132,16 @@ Partial Public Class UL_FileReviewAbove15lakhs_Add
 
             ObjTblOmMenuDetl = New DataSet
             ObjTblOmMenuDetl = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If ObjTblOmMenuDetl.Tables.Count > 0 Then
+            If ObjTblOmMenuDetl.Tables.Count > 0 AndAlso ObjTblOmMenuDetl.Tables(0).Rows.Count > 0 Then
                 With ObjTblOmMenuDetl.Tables(0).Rows(0)
 
                     StrPrevLinkName = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim, "String")
-                    strLinkURL = FnChkDBNull(.Item("link").Trim, "String")
-                    strLinkMnuTyp = FnChkDBNull(.Item("MnuType").Trim, "String")
+                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
+                    strLinkURL = FnChkDBNull(.Item("link"), "String").Trim
+                    strLinkMnuTyp = FnChkDBNull(.Item("MnuType"), "String").Trim
                     If strLinkMnuTyp = "M" Then
                         StrPrevLinkURL = strLinkURL
                     Else
@@ -164,16 +164,16 @@ Partial Public Class UL_FileReviewAbove15lakhs_Add
 
             ObjTblOmMenuDetl = New DataSet
             ObjTblOmMenuDetl = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If ObjTblOmMenuDetl.Tables.Count > 0 Then
+            If ObjTblOmMenuDetl.Tables.Count > 0 AndAlso ObjTblOmMenuDetl.Tables(0).Rows.Count > 0 Then
                 With ObjTblOmMenuDetl.Tables(0).Rows(0)
 
                     StrPrevLinkName = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim, "String")
-                    strLinkURL = FnChkDBNull(.Item("link").Trim, "String")
-                    strLinkMnuTyp = FnChkDBNull(.Item("MnuType").Trim, "String")
+                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
+                    strLinkURL = FnChkDBNull(.Item("link"), "String").Trim
+                    strLinkMnuTyp = FnChkDBNull(.Item("MnuType"), "String").Trim
                     If strLinkMnuTyp = "M" Then
                         StrPrevLinkURL = strLinkURL
                     Else
