@@ -261,6 +261,7 @@ Partial Public Class UL_FileReviewAbove15lakhs_Add
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As DataView)
         Dim StrPrefix As String
         Try
+            StrPrefix = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim nodelist As XmlNodeList, CtlNode As XmlNode, StrXPath As String
             For IntIndex As Integer = 0 To DView.Count - 1
                 StrXPath = "DETAIL/Table[PageCtlName='" & Mid(DView(IntIndex)("Name"), StrPrefix.Length + 2) & "']/PageCtlName"
