@@ -334,7 +334,7 @@ Partial Public Class UL_FileReviewAbove15lakhs_Add : Inherits System.Web.UI.Page
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                LastScript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrCustomMsg & "');"
+                LastScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrCustomMsg) & "');"
 
                 ' A Process message after a toolbar action hands the screen type to
                 ' FnAfterTBaction. A Validations message instead puts back the toolbar action
