@@ -283,7 +283,7 @@ End Function
                     If strVar(intCount) <> "" Then
                         ReDim strVarSplit(2)
                         strVarSplit = FnSplit(strVar(intCount), "|")
-                        If strVarSplit(0) <> "" Then
+                        If strVarSplit(0) <> "" AndAlso strVarSplit.Length > 1 Then
                             Session(strVarSplit(0)) = strVarSplit(1)
                         End If
                     End If
@@ -414,7 +414,7 @@ End Function
                         CType(TXTSlNo, TextBox).Text = strWords(3).ToString
                 End Select
             Next
-            If strWords.Length > 1 Then
+            If strWords.Length > 2 Then
                 Select Case strWords(2)
                     ' Action "C" is stored in ToolTxt as "C", but the toolbar runs as "M". An
                     ' empty action becomes "Z".
