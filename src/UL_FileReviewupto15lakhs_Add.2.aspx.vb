@@ -230,19 +230,19 @@ Partial Public Class UL_FileReviewupto15lakhs_Add
             Dim dsUpMnu As New DataSet
             dsUpMnu = ObjOmMgr.FnGetUpMenuDetl((FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) _
                     + Session("evUsrId")) + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dsUpMnu.Tables.Count > 0 Then
+            If dsUpMnu.Tables.Count > 0 AndAlso dsUpMnu.Tables(0).Rows.Count > 0 Then
                 Dim dr As DataRow
                 dr = dsUpMnu.Tables(0).Rows(0)
                 Dim strOldValue As String
                 Dim strLink As String
                 Dim mnuType As String
                 strOldValue = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("AccessRights").Trim(), "String")
-                strLink = FnChkDBNull(dr("link").Trim(), "String")
-                mnuType = FnChkDBNull(dr("MnuType").Trim(), "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("AccessRights"), "String").Trim()
+                strLink = FnChkDBNull(dr("link"), "String").Trim()
+                mnuType = FnChkDBNull(dr("MnuType"), "String").Trim()
                 If mnuType = "M" Then
                     strLink = strLink
                 Else
@@ -265,19 +265,19 @@ Partial Public Class UL_FileReviewupto15lakhs_Add
             Dim dsUpMnu As New DataSet
             dsUpMnu = ObjOmMgr.FnGetTopMenuDetl((FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) _
                     + Session("evUsrId")) + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dsUpMnu.Tables.Count > 0 Then
+            If dsUpMnu.Tables.Count > 0 AndAlso dsUpMnu.Tables(0).Rows.Count > 0 Then
                 Dim dr As DataRow
                 dr = dsUpMnu.Tables(0).Rows(0)
                 Dim strOldValue As String
                 Dim strLink As String
                 Dim mnuType As String
                 strOldValue = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath").Trim(), "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("AccessRights").Trim(), "String")
-                strLink = FnChkDBNull(dr("link").Trim(), "String")
-                mnuType = FnChkDBNull(dr("MnuType").Trim(), "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath"), "String").Trim() + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(dr("AccessRights"), "String").Trim()
+                strLink = FnChkDBNull(dr("link"), "String").Trim()
+                mnuType = FnChkDBNull(dr("MnuType"), "String").Trim()
                 If mnuType = "M" Then
                     strLink = strLink
                 Else
