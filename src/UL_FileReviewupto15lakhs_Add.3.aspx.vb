@@ -539,7 +539,7 @@ Partial Public Class UL_FileReviewupto15lakhs_Add
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strCtlPrefix As String
+        Dim strCtlPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim strCtlName As String
         Dim intcnt As Integer
         Dim xNodelist As XmlNodeList
