@@ -296,7 +296,7 @@ Partial Public Class UL_FileReviewupto15lakhs_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                StrScriptToRegister = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & hdnBtnType & "', 'Alert',true,'" & HdnDefaultFocus & "','" & hdnDefaultEvent & "','" & hdnProceedAction & "');"
+                StrScriptToRegister = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & hdnBtnType & "', 'Alert',true,'" & HdnDefaultFocus & "','" & hdnDefaultEvent & "','" & hdnProceedAction & "');"
                 ' Process is checked before Validations. When a message holds both types, only the
                 ' Process branch runs.
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
