@@ -297,7 +297,7 @@ Partial Public Class UL_FileReviewupto15lakhs_Add
                         ' The Split below replaces this array, so its size here has no effect.
                         ReDim StrNewSplit(2)
                         StrNewSplit = FnSplit(StrSplit(inti), "|")
-                        If StrNewSplit(0) <> "" Then
+                        If StrNewSplit(0) <> "" AndAlso StrNewSplit.Length > 1 Then
                             Session(StrNewSplit(0)) = StrNewSplit(1)
                         End If
                     End If
@@ -405,7 +405,10 @@ Partial Public Class UL_FileReviewupto15lakhs_Add
                     End If
                 End With
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String")).Selected = True
+            Dim selItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(strValue, "String"))
+            If Not selItem Is Nothing Then
+                selItem.Selected = True
+            End If
         Catch ex As Exception
             Throw
         End Try
@@ -426,7 +429,7 @@ Partial Public Class UL_FileReviewupto15lakhs_Add
                 End Select
             Next
 
-            If StrSesVar.Length > 1 Then
+            If StrSesVar.Length > 2 Then
                 Select Case StrSesVar(2)
                     ' Mode "C" keeps ToolTxt as "C" but drives the toolbar as "M".
                     Case "C"
@@ -441,7 +444,7 @@ Partial Public Class UL_FileReviewupto15lakhs_Add
                 End Select
 
             Else
-                ' With fewer than two fields, the mode is set to "Z" without running the toolbar
+                ' With fewer than three fields, the mode is set to "Z" without running the toolbar
                 ' actions.
                 ToolTxt.Value = "Z"
             End If
