@@ -278,6 +278,7 @@ Partial Class UL_LoanAppMaster_Add
         Dim StrPreFix As String
         Dim i As Integer
         Try
+            StrPreFix = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For i = 0 To DView.Count - 1
                 ' For each row of the view, the first PageCtlCaption under the matching
                 ' DETAIL/Table entry is overwritten with the row's Value. Rows with no matching
