@@ -282,14 +282,13 @@ Partial Public Class UL_LoanAppMaster_Add
 
                 'Each value of the String array is checked to see if there is a value
                 For Cnt = 0 To StrSessionVars.Length - 1
-                    ' Entries look like Name|Value. An entry without a pipe has no index 1 and
-                    ' throws.
+                    ' Entries look like Name|Value. An entry without a pipe is skipped.
                     If Not StrSessionVars(Cnt) = "" Then
                         ReDim StrValSplit(2)
                         'Splits the string array according to the Pipe character |
                         StrValSplit = FnSplit(StrSessionVars(Cnt), "|")
                         'The Value is assigned to the session according to the string returned. Assigned to the first position string index with the index 0
-                        If Not StrValSplit(0) = "" Then Session(StrValSplit(0)) = StrValSplit(1)
+                        If Not StrValSplit(0) = "" AndAlso StrValSplit.Length > 1 Then Session(StrValSplit(0)) = StrValSplit(1)
                     End If
 
                 Next
@@ -381,7 +380,7 @@ Partial Public Class UL_LoanAppMaster_Add
                         DirectCast(TXTSI_No, TextBox).Text = ArrySess(3).ToString()
                 End Select
             Next
-            If ArrySess.Length > 1 Then
+            If ArrySess.Length > 2 Then
                 Select Case ArrySess(2)
                     ' A "C" action keeps "C" in ToolTxt but sets up the toolbar in "M" mode.
                     Case "C"
@@ -395,7 +394,7 @@ Partial Public Class UL_LoanAppMaster_Add
                         Call FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With one part or fewer there is no action, so "Z" is set without calling
+                ' With two parts or fewer there is no action, so "Z" is set without calling
                 ' FnToolbarActions.
                 ToolTxt.Value = "Z"
             End If
