@@ -154,15 +154,15 @@ Partial Public Class UL_LoanAppMaster_View
                                              FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), _
                                              Session("evUsrId"), _
                                              Session("evJobRole"))
-            If dsChldDtl.Tables.Count > 0 Then
+            If dsChldDtl.Tables.Count > 0 AndAlso dsChldDtl.Tables(0).Rows.Count > 0 Then
                 With dsChldDtl.Tables(0).Rows(0)
                     strHdnVlTemp = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim, "String")
-                    strUplink = FnChkDBNull(.Item("link").Trim, "String")
-                    strMnuType = FnChkDBNull(.Item("MnuType").Trim, "String")
+                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
+                    strUplink = FnChkDBNull(.Item("link"), "String").Trim
+                    strMnuType = FnChkDBNull(.Item("MnuType"), "String").Trim
                     If strMnuType = "M" Then
                         strMid = strUplink
                     Else
@@ -197,15 +197,15 @@ Partial Public Class UL_LoanAppMaster_View
                                              FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), _
                                              Session("evUsrId"), _
                                              Session("evJobRole"))
-            If dsChldDtl.Tables.Count > 0 Then
+            If dsChldDtl.Tables.Count > 0 AndAlso dsChldDtl.Tables(0).Rows.Count > 0 Then
                 With dsChldDtl.Tables(0).Rows(0)
                     strHdnVlTemp = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim, "String")
-                    strLink = FnChkDBNull(.Item("link").Trim, "String")
-                    strMnuType = FnChkDBNull(.Item("MnuType").Trim, "String")
+                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
+                    strLink = FnChkDBNull(.Item("link"), "String").Trim
+                    strMnuType = FnChkDBNull(.Item("MnuType"), "String").Trim
                     If strMnuType = "M" Then
                         strMid = strLink
                     Else
