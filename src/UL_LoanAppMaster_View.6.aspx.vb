@@ -268,9 +268,8 @@ Partial Class UL_LoanAppMaster_View
                     If Not (StrList(i) = "") Then
                         ReDim StrArrVal(2)
                         StrArrVal = FnSplit(StrList(i), "|")
-                        ' Each non-empty entry needs a "|", because element 1 is read
-                        ' unguarded. Any parts after the second are ignored.
-                        If Not (StrArrVal(0) = "") Then
+                        ' An entry without a "|" is skipped. Any parts after the second are ignored.
+                        If Not (StrArrVal(0) = "") AndAlso StrArrVal.Length > 1 Then
                             Session(StrArrVal(0)) = StrArrVal(1)
                         End If
                     End If
@@ -354,7 +353,7 @@ Partial Class UL_LoanAppMaster_View
             For Cntr = 3 To StrSesSplit.Length - 1
 
             Next
-            If StrSesSplit.Length > 1 Then
+            If StrSesSplit.Length > 2 Then
                 ' Element 2 is the toolbar action. "C" is kept as the displayed mode but runs
                 ' action "M". An empty action becomes "Z".
                 Select Case StrSesSplit(2)
@@ -369,7 +368,7 @@ Partial Class UL_LoanAppMaster_View
                         FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' With fewer than two parts the mode is set to "Z" without running any toolbar
+                ' With fewer than three parts the mode is set to "Z" without running any toolbar
                 ' action.
                 ToolTxt.Value = "Z"
             End If
