@@ -352,6 +352,7 @@ Partial Public Class UL_LoanMasterStaffEntry_Add
             Dim XmlNodeList As XmlNodeList
             Dim NodePath As String
             Dim ModulePrefix As String
+            ModulePrefix = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
             For intLoop = 0 To DView.Count - 1
                 NodePath = "DETAIL/Table[PageCtlName='" & Mid(DView(intLoop)("Name"), ModulePrefix.Length + 2) & "']/PageCtlName"
