@@ -117,7 +117,7 @@ End Class
 
 ' The rest of the life cycle that issues 7-9 ask of a register, walked as a person does (also used by
 ' FileReviewTests and LoanRegistersTests): the checker approves and rejects, Modify brings the record
-' back, History shows the old version, View is read-only, Print and GetIt find it, a Delete is approved,
+' back, History shows the old version and is audited, View is read-only, Print and GetIt find it, a Delete is approved,
 ' a draft comes back by Get draft. keys: the key fields, the last named TXT + the table's key column;
 ' fld: an input the maker fills; getIt: what a person types in the GetIt box.
 Friend Module RegisterWalk
@@ -131,7 +131,9 @@ Friend Module RegisterWalk
         Open(page, "checker1", "U", keys).Tool("R")
         Open(page, "maker1", "M", keys).Tool("C", New Dictionary(Of String, String) From {{fld, "two"}})
         Open(page, "checker1", "U", keys).Tool("A")
-        Assert.Equal("one", Field(Open(page, "maker1", "H", keys).Html, fld))
+        Reg = Open(page, "maker1", "H", keys)
+        Assert.Equal("one", Field(Reg.Html, fld))
+        Assert.NotEqual(0L, Scalar("SELECT COUNT(*) FROM FRW_tAuditTrail WHERE UsrId = 'MAKER1' AND MnuId = @p0 AND Action = 'History' AND LoggedAt > now() - interval '1 minute'", Regex.Match(Reg.Path, "MID=([^&]*)").Groups(1).Value))
         Reg = Open(page, "maker1", "V", keys)
         Assert.Equal("two", Field(Reg.Html, fld))
         Assert.Matches("<input[^>]*name=""" & fld & """[^>]*disabled", Reg.Html)
