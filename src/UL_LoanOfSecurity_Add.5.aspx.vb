@@ -365,7 +365,7 @@ Partial Public Class UL_LoanOfSecurity_Add
 						ReDim StrSubArray(2)
 						StrSubArray = FnSplit(StrArray(i), "|")
 
-						If StrSubArray(0) <> "" Then
+						If StrSubArray(0) <> "" AndAlso StrSubArray.Length > 1 Then
 							Session(StrSubArray(0)) = StrSubArray(1)
 						End If
 					End If
@@ -516,10 +516,12 @@ Partial Public Class UL_LoanOfSecurity_Add
 				TblDt = Nothing
 			End If
 
-			' Reselects the value captured before Items.Clear, so that value must exist in the new
+			' Reselects the value captured before Items.Clear when that value exists in the new
 			' list. An empty code matches the "<Select>" item added above, so a fill with nothing
 			' selected always finds an item.
-			ctrlName.Items.FindByValue(FnChkDBNull(StrSelectCode, "String")).Selected = True
+			If Not IsNothing(ctrlName.Items.FindByValue(FnChkDBNull(StrSelectCode, "String"))) Then
+				ctrlName.Items.FindByValue(FnChkDBNull(StrSelectCode, "String")).Selected = True
+			End If
 
 		Catch Excep As Exception
 			Throw
