@@ -106,15 +106,15 @@ Partial Public Class UL_PENWAIREG_Add
         Try
             dsMenuDetl = New DataSet
             dsMenuDetl = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
-            If dsMenuDetl.Tables.Count > 0 Then
+            If dsMenuDetl.Tables.Count > 0 AndAlso dsMenuDetl.Tables(0).Rows.Count > 0 Then
                 With dsMenuDetl.Tables(0).Rows(0)
                     CurStrScrId = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = CStr(FnChkDBNull(.Item("MId").Trim, "String") + "|")
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim, "String")
-                    strHref = CType(FnChkDBNull(.Item("link").Trim, "String"), String)
-                    strMnuType = CType(FnChkDBNull(.Item("MnuType").Trim, "String"), String)
+                    HdnPageQryStrVal.Value = CStr(FnChkDBNull(.Item("MId"), "String").Trim + "|")
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
+                    strHref = CType(FnChkDBNull(.Item("link"), "String").Trim, String)
+                    strMnuType = CType(FnChkDBNull(.Item("MnuType"), "String").Trim, String)
                     'For the Menu Type M bind the Links without Query string
                     If strMnuType = "M" Then
                         strPassHref = strHref
@@ -145,15 +145,15 @@ Partial Public Class UL_PENWAIREG_Add
         Try
             dsMenuDetl = New DataSet
             dsMenuDetl = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), CStr(Session("evUsrId")), CStr(Session("evJobRole")))
-            If dsMenuDetl.Tables.Count > 0 Then
+            If dsMenuDetl.Tables.Count > 0 AndAlso dsMenuDetl.Tables(0).Rows.Count > 0 Then
                 With dsMenuDetl.Tables(0).Rows(0)
                     CurStrScrId = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = CStr(FnChkDBNull(.Item("MId").Trim, "String") + "|")
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim, "String")
-                    strHref = CType(FnChkDBNull(.Item("link").Trim, "String"), String)
-                    strMnuType = CType(FnChkDBNull(.Item("MnuType").Trim, "String"), String)
+                    HdnPageQryStrVal.Value = CStr(FnChkDBNull(.Item("MId"), "String").Trim + "|")
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
+                    strHref = CType(FnChkDBNull(.Item("link"), "String").Trim, String)
+                    strMnuType = CType(FnChkDBNull(.Item("MnuType"), "String").Trim, String)
                     'For the Menu Type M bind the Links without Query string
                     If strMnuType = "M" Then
                         strPassHref = strHref
