@@ -300,7 +300,7 @@ Partial Class UL_PENWAIREG_Add
             Dim objNodeList As System.Xml.XmlNodeList
             Dim objNode As System.Xml.XmlNode
             Dim strSrchStr As String
-            Dim strPGCtlName As String
+            Dim strPGCtlName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             For intCtr = 0 To DView.Count - 1
                 strSrchStr = "DETAIL/Table[PageCtlName='" & Mid(DView(intCtr).Item("Name"), strPGCtlName.Length + 2) & "']/PageCtlName"
                 objNode = xmlDoc.SelectSingleNode(strSrchStr)
