@@ -289,7 +289,7 @@ Partial Public Class UL_PENWAIREG_Add
                 Exit Function
             End If
             Dim StrScript As String
-            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & BtnType & "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "','" & StrMsgScript & "');"
+            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "','" & StrMsgScript & "');"
             If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
                 ' The screen type comes from ViewState when present. Otherwise it is "Y" with a
                 ' child page and "N" without one.
