@@ -132,19 +132,19 @@ Partial Public Class UL_PENWAIREG_View
             DsMenu = New DataSet
             DsMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
 
-            If DsMenu.Tables.Count > 0 Then
+            If DsMenu.Tables.Count > 0 AndAlso DsMenu.Tables(0).Rows.Count > 0 Then
                 Dim DrMenu As DataRow
                 DrMenu = DsMenu.Tables(0).Rows(0)
 
                 StrQryStrVal = HdnPageQryStrVal.Value
 
-                HdnPageQryStrVal.Value = FnChkDBNull(DrMenu("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("AccessRights").Trim, "String")
+                HdnPageQryStrVal.Value = Trim(FnChkDBNull(DrMenu("MId"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(DrMenu("ScrId"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(DrMenu("MenuPath"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(DrMenu("AccessRights"), "String"))
 
-                StrLink = FnChkDBNull(DrMenu("link").Trim, "String")
-                StrMnuType = FnChkDBNull(DrMenu("MnuType").Trim, "String")
+                StrLink = Trim(FnChkDBNull(DrMenu("link"), "String"))
+                StrMnuType = Trim(FnChkDBNull(DrMenu("MnuType"), "String"))
 
                 If StrMnuType = "M" Then
                     StrUrl = StrLink
@@ -178,19 +178,19 @@ Partial Public Class UL_PENWAIREG_View
             DsMenu = New DataSet
             DsMenu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
 
-            If DsMenu.Tables.Count > 0 Then
+            If DsMenu.Tables.Count > 0 AndAlso DsMenu.Tables(0).Rows.Count > 0 Then
                 Dim DrMenu As DataRow
                 DrMenu = DsMenu.Tables(0).Rows(0)
 
                 StrQryStrVal = HdnPageQryStrVal.Value
 
-                HdnPageQryStrVal.Value = FnChkDBNull(DrMenu("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("AccessRights").Trim, "String")
+                HdnPageQryStrVal.Value = Trim(FnChkDBNull(DrMenu("MId"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(DrMenu("ScrId"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(DrMenu("MenuPath"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(DrMenu("AccessRights"), "String"))
 
-                StrLink = FnChkDBNull(DrMenu("link").Trim, "String")
-                StrMnuType = FnChkDBNull(DrMenu("MnuType").Trim, "String")
+                StrLink = Trim(FnChkDBNull(DrMenu("link"), "String"))
+                StrMnuType = Trim(FnChkDBNull(DrMenu("MnuType"), "String"))
 
                 If StrMnuType = "M" Then
                     StrUrl = StrLink
