@@ -271,7 +271,7 @@ Partial Public Class UL_PENWAIREG_View
                         ReDim strOMTagVal1(2)
                         strOMTagVal1 = FnSplit(strOMTagVal(intI), "|")
 
-                        If strOMTagVal1(0) <> "" Then
+                        If strOMTagVal1(0) <> "" AndAlso strOMTagVal1.Length > 1 Then
                             Session(strOMTagVal1(0)) = strOMTagVal1(1)
                         End If
                     End If
@@ -351,7 +351,7 @@ Partial Public Class UL_PENWAIREG_View
             For intCtr = 3 To intLen                                                                'From 3 as the first 3 elements in the array will have the MID, SCR and MPT
             Next
 
-            If (strKeyFldValPairs.Length > 1) Then                                                  ' If the length is greater than 1 then to to fetch hte record
+            If (strKeyFldValPairs.Length > 2) Then                                                  ' If the length is greater than 2 then to to fetch hte record
 
                 ' Element 2 holds the toolbar tag. "C" keeps C in ToolTxt but runs the toolbar
                 ' action for M, and an empty tag runs Z.
