@@ -104,15 +104,15 @@ Partial Public Class UL_RephaseReg_Add
             dsUpMenuDetl = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session.Item("evUsrId") + _
                          CType(Now.TimeOfDay.ToString, String), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), _
                         Session.Item("evUsrId"), Session.Item("evJobRole"))
-            If dsUpMenuDetl.Tables.Count > 0 Then
+            If dsUpMenuDetl.Tables.Count > 0 AndAlso dsUpMenuDetl.Tables(0).Rows.Count > 0 Then
                 dr = (dsUpMenuDetl.Tables(0).Rows(0))
                 HdnTempValue = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId").Trim(), "String") + "|"  'Menu ID
-                HdnPageQryStrVal.Value += (FnChkDBNull(dr("ScrId").Trim(), "String") + "|") 'Screen ID
-                HdnPageQryStrVal.Value += (FnChkDBNull(dr("MenuPath").Trim(), "String") + "|") 'Menu Path
-                HdnPageQryStrVal.Value += (FnChkDBNull(dr("AccessRights").Trim(), "String"))
-                strLink = FnChkDBNull(dr("link").Trim(), "String")
-                strMenuType = FnChkDBNull(dr("MnuType").Trim(), "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId"), "String").Trim() + "|"  'Menu ID
+                HdnPageQryStrVal.Value += (FnChkDBNull(dr("ScrId"), "String").Trim() + "|") 'Screen ID
+                HdnPageQryStrVal.Value += (FnChkDBNull(dr("MenuPath"), "String").Trim() + "|") 'Menu Path
+                HdnPageQryStrVal.Value += (FnChkDBNull(dr("AccessRights"), "String").Trim())
+                strLink = FnChkDBNull(dr("link"), "String").Trim()
+                strMenuType = FnChkDBNull(dr("MnuType"), "String").Trim()
                 If strMenuType = "M" Then
                     strNextMenuID = strLink
                 Else
@@ -144,15 +144,15 @@ Partial Public Class UL_RephaseReg_Add
                          CType(Now.TimeOfDay.ToString, String), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), _
                         Session.Item("evUsrId"), Session.Item("evJobRole"))
 
-            If dsTopMenuDetl.Tables.Count > 0 Then
+            If dsTopMenuDetl.Tables.Count > 0 AndAlso dsTopMenuDetl.Tables(0).Rows.Count > 0 Then
                 dr = (dsTopMenuDetl.Tables(0).Rows(0))
                 HdnTempValue = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId").Trim(), "String") + "|"  'Menu ID
-                HdnPageQryStrVal.Value += (FnChkDBNull(dr("ScrId").Trim(), "String") + "|") 'Screen ID
-                HdnPageQryStrVal.Value += (FnChkDBNull(dr("MenuPath").Trim(), "String") + "|") 'Menu Path
-                HdnPageQryStrVal.Value += (FnChkDBNull(dr("AccessRights").Trim(), "String"))
-                strLink = FnChkDBNull(dr("link").Trim(), "String")
-                strMenuType = FnChkDBNull(dr("MnuType").Trim(), "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId"), "String").Trim() + "|"  'Menu ID
+                HdnPageQryStrVal.Value += (FnChkDBNull(dr("ScrId"), "String").Trim() + "|") 'Screen ID
+                HdnPageQryStrVal.Value += (FnChkDBNull(dr("MenuPath"), "String").Trim() + "|") 'Menu Path
+                HdnPageQryStrVal.Value += (FnChkDBNull(dr("AccessRights"), "String").Trim())
+                strLink = FnChkDBNull(dr("link"), "String").Trim()
+                strMenuType = FnChkDBNull(dr("MnuType"), "String").Trim()
                 If strMenuType = "M" Then
                     strNextMenuID = strLink
                 Else
