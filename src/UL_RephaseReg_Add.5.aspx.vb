@@ -291,7 +291,7 @@ Partial Public Class UL_RephaseReg_Add
 
 
             Dim StrScript As String
-            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnTyp & "', 'Alert',true,'" & StrNoEvt & "','" & StrYesEvt & "','" & StrTempMsg & "');" '"ok" to get default event from custmized messagebox 
+            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnTyp & "', 'Alert',true,'" & StrNoEvt & "','" & StrYesEvt & "','" & HttpUtility.JavaScriptStringEncode(StrTempMsg) & "');" '"ok" to get default event from custmized messagebox 
             If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
 
                 Dim StrTempMnuScrTyp As String
