@@ -328,7 +328,7 @@ Partial Public Class UL_RephaseReg_Add
             Dim xmlNodList As XmlNodeList
             Dim xmlnod As XmlNode
             Dim strPGDP As String
-
+            strPGDP = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
             For intCnt = 0 To DView.Count - 1
                 Dim StrXpath As String = "DETAIL/Table[PageCtlName='" & Mid(DView.Item(intCnt).Item("Name"), strPGDP.Length + 2) & "']/PageCtlName"
