@@ -249,7 +249,7 @@ Partial Public Class UL_SARFAESI_Add
                     If SesVar(i) <> "" Then
                         Dim SesKeyValue(2) As String
                         SesKeyValue = FnSplit(SesVar(i), "|")
-                        If SesKeyValue(0) <> "" Then
+                        If SesKeyValue(0) <> "" AndAlso SesKeyValue.Length > 1 Then
                             Session(SesKeyValue(0)) = SesKeyValue(1)
                         End If
                     End If
@@ -366,7 +366,10 @@ Partial Public Class UL_SARFAESI_Add
                 End If
                 dtListItem = Nothing
             End If
-            ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrOPVal, "String"))).Selected = True
+            Dim SelItem As ListItem = ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrOPVal, "String")))
+            If SelItem IsNot Nothing Then
+                SelItem.Selected = True
+            End If
 
         Catch
             Throw
@@ -414,7 +417,7 @@ Partial Public Class UL_SARFAESI_Add
                         CType(TXTOpNo, TextBox).Text = MsgVal(6).ToString()
                 End Select
             Next
-            If MsgVal.Length > 1 Then
+            If MsgVal.Length > 2 Then
                 ' Part 2 is the action. "C" is shown as C but the toolbar runs as "M", and an
                 ' empty action becomes "Z".
                 Select Case MsgVal(2)
@@ -430,7 +433,7 @@ Partial Public Class UL_SARFAESI_Add
                 End Select
 
             Else
-                ' With fewer than two parts the page shows "Z" but runs no toolbar action.
+                ' With fewer than three parts the page shows "Z" but runs no toolbar action.
                 ToolTxt.Value = "Z"
             End If
 
