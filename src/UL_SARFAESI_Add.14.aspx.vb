@@ -165,7 +165,7 @@ Partial Public Class UL_SARFAESI_Add
                       "  </Table>" & _
                       "  <Table>" & _
                         "    <PageCtlName>AckDetails</PageCtlName>" & _
-                        "    <PageCtlCaption>Taluk</PageCtlCaption>" & _
+                        "    <PageCtlCaption>Ack.Details</PageCtlCaption>" & _
                       "  </Table>" & _
                       "  <Table>" & _
                         "    <PageCtlName>AckDetails2</PageCtlName>" & _
