@@ -154,20 +154,20 @@ Partial Public Class UL_SARFAESI_Add
             Dim DsCloseMenu As New DataSet
             Dim strLinkToNav As String
             DsCloseMenu = ObjOmMgr.FnGetUpMenuDetl((FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)) + (Session("evUsrId")) + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If DsCloseMenu.Tables.Count > 0 Then
+            If DsCloseMenu.Tables.Count > 0 AndAlso DsCloseMenu.Tables(0).Rows.Count > 0 Then
                 Dim DRCloseMenu As DataRow = DsCloseMenu.Tables(0).Rows(0)
                 Dim strtmpPgHdn As String
                 Dim strUpNav As String
                 Dim strUpMnuTyp As String
                 Dim strscript As String
                 strtmpPgHdn = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(DRCloseMenu("MId").Trim, "String") + "|"
+                HdnPageQryStrVal.Value = FnChkDBNull(DRCloseMenu("MId"), "String").ToString.Trim + "|"
 
-                HdnPageQryStrVal.Value += FnChkDBNull(DRCloseMenu("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DRCloseMenu("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DRCloseMenu("AccessRights").Trim, "String")
-                strLinkToNav = FnChkDBNull(DRCloseMenu("link").Trim, "String")
-                strUpMnuTyp = FnChkDBNull(DRCloseMenu("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value += FnChkDBNull(DRCloseMenu("ScrId"), "String").ToString.Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DRCloseMenu("MenuPath"), "String").ToString.Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DRCloseMenu("AccessRights"), "String").ToString.Trim
+                strLinkToNav = FnChkDBNull(DRCloseMenu("link"), "String").ToString.Trim
+                strUpMnuTyp = FnChkDBNull(DRCloseMenu("MnuType"), "String").ToString.Trim
                 If strUpMnuTyp = "M" Then
                     strUpNav = strLinkToNav
                 Else
@@ -188,19 +188,19 @@ Partial Public Class UL_SARFAESI_Add
             Dim DsCloseMenu As New DataSet
             Dim strLinkToNav As String
             DsCloseMenu = ObjOmMgr.FnGetTopMenuDetl((FnRetPageHdnVal(HdnPageQryStrVal.Value, 2)) + (Session("evUsrId")) + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If DsCloseMenu.Tables.Count > 0 Then
+            If DsCloseMenu.Tables.Count > 0 AndAlso DsCloseMenu.Tables(0).Rows.Count > 0 Then
                 Dim DRCloseMenu As DataRow = DsCloseMenu.Tables(0).Rows(0)
                 Dim strtmpPgHdn As String
                 Dim strUpNav As String
                 Dim strUpMnuTyp As String
                 Dim strscript As String
                 strtmpPgHdn = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(DRCloseMenu("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DRCloseMenu("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DRCloseMenu("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DRCloseMenu("AccessRights").Trim, "String")
-                strLinkToNav = FnChkDBNull(DRCloseMenu("link").Trim, "String")
-                strUpMnuTyp = FnChkDBNull(DRCloseMenu("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(DRCloseMenu("MId"), "String").ToString.Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DRCloseMenu("ScrId"), "String").ToString.Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DRCloseMenu("MenuPath"), "String").ToString.Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DRCloseMenu("AccessRights"), "String").ToString.Trim
+                strLinkToNav = FnChkDBNull(DRCloseMenu("link"), "String").ToString.Trim
+                strUpMnuTyp = FnChkDBNull(DRCloseMenu("MnuType"), "String").ToString.Trim
                 If strUpMnuTyp = "M" Then
                     strUpNav = strLinkToNav
                 Else
