@@ -115,15 +115,15 @@ Partial Public Class UL_SARPERREG_Add : Inherits System.Web.UI.Page
             Dim DsMnuDetl As New DataSet
             Dim strLinkScr, strMenuType, strLink, strScript, TempPgQryStrVal As String
             DsMnuDetl = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session.Item("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session.Item("evUsrId"), Session("evJobRole"))
-            If DsMnuDetl.Tables.Count > 0 Then
+            If DsMnuDetl.Tables.Count > 0 AndAlso DsMnuDetl.Tables(0).Rows.Count > 0 Then
                 With DsMnuDetl.Tables(0).Rows(0)
                     TempPgQryStrVal = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim, "String")
-                    strLink = FnChkDBNull(.Item("link").Trim, "String")
-                    strMenuType = FnChkDBNull(.Item("MnuType").Trim, "String")
+                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
+                    strLink = FnChkDBNull(.Item("link"), "String").Trim
+                    strMenuType = FnChkDBNull(.Item("MnuType"), "String").Trim
                     If strMenuType = "M" Then
                         strLinkScr = strLink
                     Else
@@ -146,15 +146,15 @@ Partial Public Class UL_SARPERREG_Add : Inherits System.Web.UI.Page
             Dim DsMnuDetl As New DataSet
             Dim strLinkScr, strMenuType, strLink, strScript, TempPgQryStrVal As String
             DsMnuDetl = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session.Item("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session.Item("evUsrId"), Session("evJobRole"))
-            If DsMnuDetl.Tables.Count > 0 Then
+            If DsMnuDetl.Tables.Count > 0 AndAlso DsMnuDetl.Tables(0).Rows.Count > 0 Then
                 With DsMnuDetl.Tables(0).Rows(0)
                     TempPgQryStrVal = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath").Trim, "String") + "|"
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim, "String")
-                    strLink = FnChkDBNull(.Item("link").Trim, "String")
-                    strMenuType = FnChkDBNull(.Item("MnuType").Trim, "String")
+                    HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim + "|"
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
+                    strLink = FnChkDBNull(.Item("link"), "String").Trim
+                    strMenuType = FnChkDBNull(.Item("MnuType"), "String").Trim
                     If strMenuType = "M" Then
                         strLinkScr = strLink
                     Else
