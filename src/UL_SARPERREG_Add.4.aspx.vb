@@ -286,6 +286,7 @@ Partial Public Class UL_SARPERREG_Add
         Dim StrCapCon As String
         Dim intCtr As Integer
         Try
+            StrCapCon = FnRetPageHdnVal(HdnPageQryStrVal.Value, TTC_PgHdn.MnuId)
             For intCtr = 0 To DView.Count - 1
                 StrPath = "DETAIL/Table[PageCtlName='" & Mid(DView(intCtr).Item("Name"), StrCapCon.Length + 2) & "']/PageCtlName"
                 xmlnod = xmlDoc.SelectSingleNode(StrPath)
