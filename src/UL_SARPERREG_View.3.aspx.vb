@@ -356,16 +356,16 @@ Partial Public Class UL_SARPERREG_View
         Try
             dsData = New DataSet()
             dsData = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString(), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dsData.Tables.Count > 0 Then
+            If dsData.Tables.Count > 0 AndAlso dsData.Tables(0).Rows.Count > 0 Then
                 With dsData.Tables(0).Rows(0)
                     'This hack for to pass hidden values of string
                     strHdnTemp = HdnPageQryStrVal.Value
-                    HdnPageQryStrVal.Value = (FnChkDBNull(.Item("MId").Trim, "String") + "|")
-                    HdnPageQryStrVal.Value += (FnChkDBNull(.Item("ScrId").Trim, "String") + "|")
-                    HdnPageQryStrVal.Value += (FnChkDBNull(.Item("MenuPath").Trim, "String") + "|")
-                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights").Trim, "String")
-                    StrMnuPath = FnChkDBNull(.Item("link").Trim, "String")
-                    strMnuType = FnChkDBNull(.Item("MnuType").Trim, "String")
+                    HdnPageQryStrVal.Value = (FnChkDBNull(.Item("MId"), "String").Trim + "|")
+                    HdnPageQryStrVal.Value += (FnChkDBNull(.Item("ScrId"), "String").Trim + "|")
+                    HdnPageQryStrVal.Value += (FnChkDBNull(.Item("MenuPath"), "String").Trim + "|")
+                    HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
+                    StrMnuPath = FnChkDBNull(.Item("link"), "String").Trim
+                    strMnuType = FnChkDBNull(.Item("MnuType"), "String").Trim
                     If strMnuType = "M" Then
                         StrMnuPath = StrMnuPath
                     Else
