@@ -25,9 +25,7 @@ Partial Class UL_SARPERREG_View
         Try
             dsFlds = New DataSet
             dsFlds = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dsFlds.Tables.Count > 0 Then
-                ' Only the table count is checked. A returned first table must hold at least one
-                ' row, or Rows(0) raises an exception that goes up to the caller.
+            If dsFlds.Tables.Count > 0 AndAlso dsFlds.Tables(0).Rows.Count > 0 Then
                 Dim dr As DataRow = dsFlds.Tables(0).Rows(0)
                 ' The hidden field is overwritten with the target menu's fields only so that
                 ' FnRetPageHdnVal can read them back by position when building the link. It is
@@ -36,11 +34,11 @@ Partial Class UL_SARPERREG_View
                 ' This builds the pipe-separated layout read everywhere else by position: 1 menu
                 ' id, 2 screen id, 3 menu path, 4 access rights. For example, "10|20|Admin|RW"
                 ' gives field 2 = "20".
-                HdnPageQryStrVal.Value = FnChkDBNull(dr("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(dr("AccessRights").Trim, "String")
-                StrUrl = FnChkDBNull(dr("link").Trim, "String") : StrMnuTyp = FnChkDBNull(dr("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = Trim(FnChkDBNull(dr("MId"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(dr("ScrId"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(dr("MenuPath"), "String")) + "|"
+                HdnPageQryStrVal.Value += Trim(FnChkDBNull(dr("AccessRights"), "String"))
+                StrUrl = Trim(FnChkDBNull(dr("link"), "String")) : StrMnuTyp = Trim(FnChkDBNull(dr("MnuType"), "String"))
 
                 ' Menu type "M" uses the link as stored. Other types get ACR, MID, SCR and MPT
                 ' appended from fields 4, 1, 2 and 3.
