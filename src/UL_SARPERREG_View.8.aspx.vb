@@ -363,7 +363,7 @@ Partial Class UL_SARPERREG_View
                     Dim StrSep(2) As String
                     If Not (strValues(intLoop) = "") Then
                         StrSep = FnSplit(strValues(intLoop), "|")
-                        If Not StrSep(0) = "" Then Session(StrSep(0)) = StrSep(1)
+                        If Not StrSep(0) = "" AndAlso StrSep.Length > 1 Then Session(StrSep(0)) = StrSep(1)
                     End If
                 Next
 
@@ -448,10 +448,10 @@ Partial Class UL_SARPERREG_View
             For intLoopCols = 3 To intArrlen
             Next
             ' The third separated value is the toolbar tag. "C" is shown as "C" but runs the "M"
-            ' toolbar actions, and an empty tag becomes "Z". With one or no values, ToolTxt is set
+            ' toolbar actions, and an empty tag becomes "Z". With two or fewer values, ToolTxt is set
             ' to "Z" without running any toolbar action.
             Select Case FldValue.Length
-                Case Is > 1
+                Case Is > 2
                     Dim strEndTag As String
                     strEndTag = FldValue(2)
                     Select Case strEndTag
