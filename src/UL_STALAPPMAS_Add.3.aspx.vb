@@ -126,17 +126,17 @@ Partial Public Class UL_STALAPPMAS_Add
             DtsUpMenu = New DataSet
             DtsUpMenu = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
 
-            If DtsUpMenu.Tables.Count > 0 Then
+            If DtsUpMenu.Tables.Count > 0 AndAlso DtsUpMenu.Tables(0).Rows.Count > 0 Then
                 DrAcr = DtsUpMenu.Tables(0).Rows(0)
 
                 'Submenu Link
                 strTemp = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(DrAcr("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrAcr("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrAcr("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrAcr("AccessRights").Trim, "String")
-                StrQuery = FnChkDBNull(DrAcr("link").Trim, "String")
-                strMenuType = FnChkDBNull(DrAcr("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(DrAcr("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrAcr("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrAcr("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrAcr("AccessRights"), "String").Trim
+                StrQuery = FnChkDBNull(DrAcr("link"), "String").Trim
+                strMenuType = FnChkDBNull(DrAcr("MnuType"), "String").Trim
 
                 If strMenuType = "M" Then
                     StrQuery = StrQuery
@@ -171,17 +171,17 @@ Partial Public Class UL_STALAPPMAS_Add
             DtsUpMenu = New DataSet
             DtsUpMenu = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
 
-            If DtsUpMenu.Tables.Count > 0 Then
+            If DtsUpMenu.Tables.Count > 0 AndAlso DtsUpMenu.Tables(0).Rows.Count > 0 Then
                 DrAcr = DtsUpMenu.Tables(0).Rows(0)
 
                 'Submenu Link
                 strTemp = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(DrAcr("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrAcr("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrAcr("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(DrAcr("AccessRights").Trim, "String")
-                StrQuery = FnChkDBNull(DrAcr("link").Trim, "String")
-                strMenuType = FnChkDBNull(DrAcr("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(DrAcr("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrAcr("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrAcr("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrAcr("AccessRights"), "String").Trim
+                StrQuery = FnChkDBNull(DrAcr("link"), "String").Trim
+                strMenuType = FnChkDBNull(DrAcr("MnuType"), "String").Trim
 
                 If strMenuType = "M" Then
                     StrQuery = StrQuery
