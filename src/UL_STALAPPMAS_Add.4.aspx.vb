@@ -380,6 +380,7 @@ Partial Public Class UL_STALAPPMAS_Add
         Try
             Dim Intcount As Integer
             Dim StrScrName As String
+            StrScrName = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim xmlCapNodeList As XmlNodeList
             Dim xmlCapNode As XmlNode
             Dim StrXPath As String
