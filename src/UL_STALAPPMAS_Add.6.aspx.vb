@@ -323,7 +323,7 @@ Partial Public Class UL_STALAPPMAS_Add
                 FnRetriveFromDs() 'Setting Remarks Value for DisPlaying In Text Area For Query Action
                 Exit Function
             End If
-            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrChildMsg & "');"
+            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrChildMsg) & "');"
             ' Process is checked first, so when a message after a toolbar action holds both
             ' Process and Validations, the toolbar is not rebuilt.
             If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
