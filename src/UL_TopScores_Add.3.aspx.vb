@@ -129,16 +129,16 @@ Partial Class UL_TopScores_Add
         Try
             Dim dstemp As New DataSet
             dstemp = ObjOmMgr.FnGetUpMenuDetl(CStr(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dstemp.Tables.Count > 0 Then
+            If dstemp.Tables.Count > 0 AndAlso dstemp.Tables(0).Rows.Count > 0 Then
                 Dim drtemp As DataRow = dstemp.Tables(0).Rows(0)
                 Dim strTempQryString As String = HdnPageQryStrVal.Value
                 Dim strUpUrl As String
-                HdnPageQryStrVal.Value = FnChkDBNull(drtemp("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drtemp("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drtemp("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drtemp("AccessRights").Trim, "String")
-                Dim strLinkVal As String = FnChkDBNull(drtemp("link").Trim, "String")
-                Dim strMnuType As String = FnChkDBNull(drtemp("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drtemp("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drtemp("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drtemp("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drtemp("AccessRights"), "String").Trim
+                Dim strLinkVal As String = FnChkDBNull(drtemp("link"), "String").Trim
+                Dim strMnuType As String = FnChkDBNull(drtemp("MnuType"), "String").Trim
                 If (strMnuType = "M") Then
                     strUpUrl = strLinkVal
                 Else
@@ -160,17 +160,17 @@ Partial Class UL_TopScores_Add
         Try
             Dim dstemp As New DataSet
             dstemp = ObjOmMgr.FnGetTopMenuDetl(CStr(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dstemp.Tables.Count > 0 Then
+            If dstemp.Tables.Count > 0 AndAlso dstemp.Tables(0).Rows.Count > 0 Then
                 Dim drtemp As DataRow = dstemp.Tables(0).Rows(0)
                 Dim strTempQryString As String = HdnPageQryStrVal.Value
                 Dim strUpUrl As String
-                HdnPageQryStrVal.Value = FnChkDBNull(drtemp("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drtemp("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drtemp("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drtemp("AccessRights").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drtemp("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drtemp("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drtemp("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drtemp("AccessRights"), "String").Trim
 #Region " To Open Menu In Different Window Depending on Type"
-                Dim strLinkVal As String = FnChkDBNull(drtemp("link").Trim, "String")
-                Dim strMnuType As String = FnChkDBNull(drtemp("MnuType").Trim, "String")
+                Dim strLinkVal As String = FnChkDBNull(drtemp("link"), "String").Trim
+                Dim strMnuType As String = FnChkDBNull(drtemp("MnuType"), "String").Trim
                 If (strMnuType = "M") Then
                     strUpUrl = strLinkVal
                 Else
