@@ -324,6 +324,7 @@ Partial Public Class UL_TopScores_Add
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         Dim Prefix As String
         Try
+            Prefix = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim ii As Integer
             Dim xmlNode As XmlNode, strNodeNm As String, xmlChldList As XmlNodeList
             For ii = 0 To DView.Count - 1
