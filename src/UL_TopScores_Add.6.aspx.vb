@@ -261,7 +261,7 @@ RtnVal:
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                StrErrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & strBtnsType & "', 'Alert',true,'" & strDefFcs & "','" & strDefEvnt & "','" & strAlertMsg & "');"
+                StrErrMsg = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & strBtnsType & "', 'Alert',true,'" & strDefFcs & "','" & strDefEvnt & "','" & strAlertMsg & "');"
                 Dim strCurScrType As String
                 If AfterTbAction And FnIsMsgTypeExist(VB.UCase(StrRtnErrMsg), VB.UCase("Process")) Then
                     If Not Me.ViewState("ScrType") = Nothing Then

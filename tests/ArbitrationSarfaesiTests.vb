@@ -146,12 +146,14 @@ Friend Module RegisterWalk
         Dim Versions As String = "SELECT string_agg(RecStatus || OprtnTag, ',' ORDER BY HDU_PK_ID) FROM " & tbl & " WHERE " & Col & " = @p0"
         Assert.Equal("HN,RM,HM,HD", Scalar(Versions, Key))
         keys = New Dictionary(Of String, String)(keys)
-        keys(keys.Keys.Last()) = Key & "F"
-        Open(page, "maker1", "N", keys).Tool("F", New Dictionary(Of String, String) From {{fld, "drafted"}})
+        keys(keys.Keys.Last()) = Key & "'F"
+        Reg = Open(page, "maker1", "N", keys)
+        Reg.Tool("F", New Dictionary(Of String, String) From {{fld, "drafted"}})
+        Assert.Contains(Key & "'F", Reg.Message())
         Reg = Open(page, "maker1", "G", keys)
         Assert.Equal("drafted", Field(Reg.Html, fld))
         Reg.Tool("C")
-        Assert.Equal("UN", Scalar(Versions, Key & "F"))
+        Assert.Equal("UN", Scalar(Versions, Key & "'F"))
     End Sub
 
     ' The register opened from the menu by user, with the key fields typed before toolbar button letter.

@@ -159,7 +159,7 @@ Public Class Register
 
     ' The text of the message box the page opens (FnDispMsg's first argument), or "".
     Public Function Message() As String
-        Dim m As Match = Regex.Match(Html, "FnDispMsg\('(.*?)','")
+        Dim m As Match = Regex.Match(Html, "FnDispMsg\('((?:[^'\\]|\\.)*)'")
         Return If(m.Success, Regex.Unescape(m.Groups(1).Value), "")
     End Function
 End Class
