@@ -266,7 +266,7 @@ Partial Public Class UL_TopScores_Add
                     If StUserSess(i) <> "" Then
                         ReDim UserDetlSess(2)
                         UserDetlSess = FnSplit(StUserSess(i), "|")
-                        If UserDetlSess(0) <> "" Then
+                        If UserDetlSess(0) <> "" AndAlso UserDetlSess.Length > 1 Then
                             Session(UserDetlSess(0)) = UserDetlSess(1)
                         End If
                     End If
@@ -405,7 +405,7 @@ Partial Public Class UL_TopScores_Add
                         Me.TXTSlNo.Text = StrAryKeyFlds(3).ToString
                 End Select
             Next
-            If StrAryKeyFlds.Length > 1 Then
+            If StrAryKeyFlds.Length > 2 Then
                 Select Case StrAryKeyFlds(2)
                     Case "C"
                         ToolTxt.Value = StrAryKeyFlds(2)
@@ -418,7 +418,7 @@ Partial Public Class UL_TopScores_Add
                         Me.FnToolbarActions(ToolTxt.Value, True)
                 End Select
             Else
-                ' A single field sets ToolTxt to "Z" but runs no toolbar action, unlike the
+                ' Fewer than three fields set ToolTxt to "Z" but run no toolbar action, unlike the
                 ' empty-action case.
                 ToolTxt.Value = "Z"
             End If
