@@ -450,15 +450,15 @@ Partial Public Class UL_LoanOfSecurity_Add
             Dim dsMnu As New DataSet
             Dim drwMenu As DataRow
             dsMnu = ObjOmMgr.FnGetUpMenuDetl((FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dsMnu.Tables.Count > 0 Then
+            If dsMnu.Tables.Count > 0 AndAlso dsMnu.Tables(0).Rows.Count > 0 Then
                 drwMenu = dsMnu.Tables(0).Rows(0)
                 Dim HdnTempVal As String = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drwMenu("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drwMenu("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drwMenu("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drwMenu("AccessRights").Trim, "String")
-                Dim strLinkUrl As String = FnChkDBNull(drwMenu("link").Trim, "String")
-                Dim strMnuType As String = FnChkDBNull(drwMenu("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drwMenu("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drwMenu("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drwMenu("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drwMenu("AccessRights"), "String").Trim
+                Dim strLinkUrl As String = FnChkDBNull(drwMenu("link"), "String").Trim
+                Dim strMnuType As String = FnChkDBNull(drwMenu("MnuType"), "String").Trim
                 Dim strRetUrl As String
                 If strMnuType = "M" Then
                     strRetUrl = strLinkUrl
@@ -479,16 +479,16 @@ Partial Public Class UL_LoanOfSecurity_Add
         Try
             Dim dsTopMnu As New DataSet
             dsTopMnu = ObjOmMgr.FnGetTopMenuDetl((FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
-            If dsTopMnu.Tables.Count > 0 Then
+            If dsTopMnu.Tables.Count > 0 AndAlso dsTopMnu.Tables(0).Rows.Count > 0 Then
                 Dim drwMenu As DataRow
                 drwMenu = dsTopMnu.Tables(0).Rows(0)
                 Dim HdnTempVal As String = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(drwMenu("MId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drwMenu("ScrId").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drwMenu("MenuPath").Trim, "String") + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(drwMenu("AccessRights").Trim, "String")
-                Dim strLinkUrl As String = FnChkDBNull(drwMenu("link").Trim, "String")
-                Dim strMnuType As String = FnChkDBNull(drwMenu("MnuType").Trim, "String")
+                HdnPageQryStrVal.Value = FnChkDBNull(drwMenu("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drwMenu("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drwMenu("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(drwMenu("AccessRights"), "String").Trim
+                Dim strLinkUrl As String = FnChkDBNull(drwMenu("link"), "String").Trim
+                Dim strMnuType As String = FnChkDBNull(drwMenu("MnuType"), "String").Trim
                 Dim strRetUrl As String
                 If strMnuType = "M" Then
                     strRetUrl = strLinkUrl
