@@ -333,7 +333,7 @@ Partial Public Class UL_BnkGuarntReg_View
                 FnRetriveFromDs()
                 Exit Function
             Else
-                StrMessage = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrMsgBoxType & "');"
+                StrMessage = "<SCRIPT language='javascript'>FnDispMsg('\" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrMsgBoxType & "');"
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     Dim strScrtyp As String
                     ' Screen type precedence: ViewState value first, then "Y" if the screen has a

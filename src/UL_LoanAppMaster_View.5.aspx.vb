@@ -316,7 +316,7 @@ Partial Public Class UL_LoanAppMaster_View
             Else
                 ' MsgText is set only in the "CN" branch with a child page; otherwise an empty
                 ' string is passed here.
-                StrScriptTobeExecuted = "<SCRIPT language='javascript'>FnDispMsg('" + StrRtnErrMsg + "','','','" + BtnType + "', 'Alert',true,'" + DefEvent + "','" + DefFocus + "','" & MsgText & "');"
+                StrScriptTobeExecuted = "<SCRIPT language='javascript'>FnDispMsg('\" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + BtnType + "', 'Alert',true,'" + DefEvent + "','" + DefFocus + "','" & MsgText & "');"
 
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then

@@ -319,7 +319,7 @@ Partial Public Class UL_LoanMasterStaffEntry_Add
                 FnRetriveFromDs()
                 Exit Try
             Else
-                StrRes = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + StrMsg + "');"
+                StrRes = "<SCRIPT language='javascript'>FnDispMsg('\" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" + StrBtnType + "', 'Alert',true,'" + StrDefFocus + "','" + StrDefEvent + "','" + StrMsg + "');"
             End If
 
             ' A process message after a toolbar action takes precedence over validation messages;

@@ -285,7 +285,7 @@ Partial Public Class UL_PENWAIREG_View
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                StrToolXml = "<SCRIPT language='javascript'>FnDispMsg('" + StrRtnErrMsg + "','','','" + StrMsgButtonType + "', 'Alert',true,'" + StrDefButtonName + "','" + StrDefButtonEvent + "','" + StrInformation + "');"
+                StrToolXml = "<SCRIPT language='javascript'>FnDispMsg('\" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + StrMsgButtonType + "', 'Alert',true,'" + StrDefButtonName + "','" + StrDefButtonEvent + "','" + StrInformation + "');"
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     ' Screen type comes from ViewState if set, else Y when the page has a child
                     ' page and N otherwise. The local StrScrType hides the field of the same name.

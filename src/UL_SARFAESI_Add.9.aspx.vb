@@ -297,7 +297,7 @@ Partial Public Class UL_SARFAESI_Add
                 Exit Function
             Else
 
-                StrCall = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & strScrtyptooltip & "');"
+                StrCall = "<SCRIPT language='javascript'>FnDispMsg('\" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & strScrtyptooltip & "');"
                 ' After a toolbar action, a Process message hands the screen type to
                 ' FnAfterTBaction. A Validations message restores the previous toolbar action and
                 ' rebuilds the toolbar. The type comes from ViewState, falling back to "Y" or "N"

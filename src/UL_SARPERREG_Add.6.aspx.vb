@@ -272,7 +272,7 @@ Partial Public Class UL_SARPERREG_Add
             Else
                 'Build the XML String to call the function
                 Dim XMLValue As String
-                XMLValue = "<SCRIPT language='javascript'>FnDispMsg('" & StrRtnErrMsg & _
+                XMLValue = "<SCRIPT language='javascript'>FnDispMsg('\" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & _
                                      "','','','" & BtnStr & "', '" & "Alert" & "',true,'" & DefButton & _
                                      "','" & DefFocus & "','" & ErrMsg & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
