@@ -477,7 +477,8 @@ Partial Public Class UL_BnkGuarntReg_Add
                 End If
                 dtListItem = Nothing
             End If
-            ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrOPVal, "String"))).Selected = True
+            Dim SelItem As ListItem = ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrOPVal, "String")))
+            If SelItem IsNot Nothing Then SelItem.Selected = True
 
         Catch
             Throw

@@ -46,7 +46,8 @@ Partial Public Class UL_LoanMasterStaffEntry_Add
                 End If
                 TblDt = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrSelectCode, "String")).Selected = True
+            Dim SelItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(StrSelectCode, "String"))
+            If SelItem IsNot Nothing Then SelItem.Selected = True
         Catch
             Throw
         End Try
