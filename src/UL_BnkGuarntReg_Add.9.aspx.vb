@@ -240,7 +240,7 @@ Partial Public Class UL_BnkGuarntReg_Add
                         TXTAcctID.Text = StrKeyArr(5).ToString()
                 End Select
             Next
-            If StrKeyArr.Length > 1 Then
+            If StrKeyArr.Length > 2 Then
                 Select Case StrKeyArr(2)
                     Case "C"
                         ToolTxt.Value = StrKeyArr(2)

@@ -348,7 +348,7 @@ Partial Public Class UL_BnkGuarntReg_View
                         TXTAcctID.Text = StrKeyArr(5).ToString()
                 End Select
             Next
-            If StrKeyArr.Length > 1 Then
+            If StrKeyArr.Length > 2 Then
                 ' Action "C" is kept in ToolTxt but the toolbar is driven as "M". An empty action
                 ' becomes "Z". Any other value is used for both.
                 Select Case StrKeyArr(2)

@@ -64,7 +64,7 @@ Partial Public Class UL_LoanMasterStaffEntry_Add
                         DirectCast(TXTLonID, TextBox).Text = ArrySess(3).ToString()
                 End Select
             Next
-            If ArrySess.Length > 1 Then
+            If ArrySess.Length > 2 Then
                 Select Case ArrySess(2)
                     Case "C"
                         ToolTxt.Value = ArrySess(2)

@@ -613,7 +613,7 @@ Partial Public Class UL_LoanOfSecurity_Add
 
 			' When there is more than one part, there must be at least three, because part 2 is
 			' read as the toolbar action. A single part only sets "Z" and runs no toolbar action.
-			If StrParamArray.Length > 1 Then
+			If StrParamArray.Length > 2 Then
 
 				Select Case StrParamArray(2)
 					' "C" is kept on the toolbar but the action is run as "M".

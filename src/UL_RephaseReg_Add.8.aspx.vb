@@ -663,7 +663,7 @@ Partial Public Class UL_RephaseReg_Add
                         CType(TXTSI_No, TextBox).Text = Strtemp2(3).ToString
                 End Select
             Next
-            If Strtemp2.Length > 1 Then
+            If Strtemp2.Length > 2 Then
                 Select Case Strtemp2(2)
                     Case "C"
                         ToolTxt.Value = Strtemp2(2)
