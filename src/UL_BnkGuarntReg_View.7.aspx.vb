@@ -270,7 +270,7 @@ Partial Public Class UL_BnkGuarntReg_View
                     If StrArrSess(IntCnt) <> "" Then
                         Dim StrArrVal(2) As String
                         StrArrVal = FnSplit(StrArrSess(IntCnt), "|")
-                        If StrArrVal(0) <> "" Then
+                        If StrArrVal(0) <> "" AndAlso StrArrVal.Length > 1 Then
                             Session(StrArrVal(0)) = StrArrVal(1)
                         End If
                     End If

@@ -198,7 +198,7 @@ Partial Public Class UL_LoanMasterStaffEntry_Add
                     If Not StrSessionVars(Cnt) = "" Then
                         ReDim StrValSplit(2)
                         StrValSplit = FnSplit(StrSessionVars(Cnt), "|")
-                        If Not StrValSplit(0) = "" Then Session(StrValSplit(0)) = StrValSplit(1)
+                        If Not StrValSplit(0) = "" AndAlso StrValSplit.Length > 1 Then Session(StrValSplit(0)) = StrValSplit(1)
                     End If
                 Next
             End If

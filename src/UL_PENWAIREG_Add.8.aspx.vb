@@ -588,7 +588,7 @@ Partial Public Class UL_PENWAIREG_Add
                         ReDim strOMTagVal1(2)
                         strOMTagVal1 = FnSplit(strOMTagVal(intI), "|")
 
-                        If strOMTagVal1(0) <> "" Then
+                        If strOMTagVal1(0) <> "" AndAlso strOMTagVal1.Length > 1 Then
                             Session(strOMTagVal1(0)) = strOMTagVal1(1)
                         End If
                     End If

@@ -601,7 +601,7 @@ Partial Public Class UL_RephaseReg_Add
                     If StrArrSessVarValues(i) <> "" Then
                         Dim StrArrTemp(2) As String
                         StrArrTemp = FnSplit(StrArrSessVarValues(i), "|")
-                        If StrArrTemp(0) <> "" Then
+                        If StrArrTemp(0) <> "" AndAlso StrArrTemp.Length > 1 Then
                             Session(StrArrTemp(0)) = StrArrTemp(1)
                         End If
                     End If

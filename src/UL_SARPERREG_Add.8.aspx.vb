@@ -689,7 +689,7 @@ Partial Public Class UL_SARPERREG_Add
                     Dim StrSep(2) As String
                     If Not (strValues(intLoop) = "") Then
                         StrSep = FnSplit(strValues(intLoop), "|")
-                        If Not StrSep(0) = "" Then Session(StrSep(0)) = StrSep(1)
+                        If Not StrSep(0) = "" AndAlso StrSep.Length > 1 Then Session(StrSep(0)) = StrSep(1)
                     End If
                 Next
 
