@@ -533,7 +533,7 @@ Partial Public Class UL_BnkGuarntReg_Add
         End Try
     End Sub
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim ctlsname As String
+        Dim ctlsname As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             '================================================================================================
             'Purpose : This Procedure used to Assign the Title to the Controls

@@ -771,7 +771,7 @@ Partial Public Class UL_BnkGuarntReg_View
             Dim strXPath As String
             Dim itxmlList As System.Xml.XmlNodeList
             Dim itxmlNode As System.Xml.XmlNode
-            Dim StrFldNam As String
+            Dim StrFldNam As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
 
 
             For inti As Integer = 0 To DView.Count - 1

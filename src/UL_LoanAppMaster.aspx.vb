@@ -328,7 +328,7 @@ Partial Public Class UL_LoanAppMaster_View
 
     ' Start : Assign Caption for Child Ctls
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As System.Xml.XmlDocument, ByVal DView As DataView)
-        Dim FormSeq As String
+        Dim FormSeq As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim nodLst As XmlNodeList, nod As XmlNode
             Dim Index1 As Integer

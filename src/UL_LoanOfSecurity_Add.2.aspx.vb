@@ -563,7 +563,7 @@ Partial Public Class UL_LoanOfSecurity_Add
         Try
             Dim intCount As Integer
             Dim MainCapNode As System.Xml.XmlNodeList
-            Dim MainCaption As String
+            Dim MainCaption As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             Dim CaptionQuery As String
             Dim CaptionNode As System.Xml.XmlNode
             For intCount = 0 To DView.Count - 1

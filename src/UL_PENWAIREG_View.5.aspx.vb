@@ -308,7 +308,7 @@ Partial Public Class UL_PENWAIREG_View
     ''' </summary>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
         Dim strActCtlID As String
-        Dim strHdnPrefix As String
+        Dim strHdnPrefix As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Dim intCount As Integer
         Dim strXmlPath As String
         Dim objXmlNdParent As XmlNode

@@ -412,7 +412,7 @@ Partial Public Class UL_SARFAESI_Add
     ''' no matching node are skipped.
     ''' </summary>
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strPageCtlName As String
+        Dim strPageCtlName As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             Dim lngIndPos As Integer
             Dim XmlNdLst As XmlNodeList

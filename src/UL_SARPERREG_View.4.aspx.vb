@@ -710,7 +710,7 @@ Partial Class UL_SARPERREG_View
     End Sub
 
     Private Sub ProcAsgnCaptn(ByRef xmlDoc As XmlDocument, ByVal DView As DataView)
-        Dim strctlname As String
+        Dim strctlname As String = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
         Try
             For i As Integer = 0 To DView.Count - 1
 
