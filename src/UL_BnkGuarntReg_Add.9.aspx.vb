@@ -173,7 +173,7 @@ Partial Public Class UL_BnkGuarntReg_Add
                     If StrArrSessVarValues(i) <> "" Then
                         Dim StrArrTemp(2) As String
                         StrArrTemp = FnSplit(StrArrSessVarValues(i), "|")
-                        If StrArrTemp(0) <> "" Then
+                        If StrArrTemp(0) <> "" AndAlso StrArrTemp.Length > 1 Then
                             Session(StrArrTemp(0)) = StrArrTemp(1)
                         End If
                     End If
@@ -240,7 +240,7 @@ Partial Public Class UL_BnkGuarntReg_Add
                         TXTAcctID.Text = StrKeyArr(5).ToString()
                 End Select
             Next
-            If StrKeyArr.Length > 1 Then
+            If StrKeyArr.Length > 2 Then
                 Select Case StrKeyArr(2)
                     Case "C"
                         ToolTxt.Value = StrKeyArr(2)
@@ -477,7 +477,8 @@ Partial Public Class UL_BnkGuarntReg_Add
                 End If
                 dtListItem = Nothing
             End If
-            ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrOPVal, "String"))).Selected = True
+            Dim SelItem As ListItem = ctrlName.Items.FindByValue(CStr(FnChkDBNull(StrOPVal, "String")))
+            If SelItem IsNot Nothing Then SelItem.Selected = True
 
         Catch
             Throw

@@ -46,7 +46,8 @@ Partial Public Class UL_LoanMasterStaffEntry_Add
                 End If
                 TblDt = Nothing
             End If
-            ctrlName.Items.FindByValue(FnChkDBNull(StrSelectCode, "String")).Selected = True
+            Dim SelItem As ListItem = ctrlName.Items.FindByValue(FnChkDBNull(StrSelectCode, "String"))
+            If SelItem IsNot Nothing Then SelItem.Selected = True
         Catch
             Throw
         End Try
@@ -63,7 +64,7 @@ Partial Public Class UL_LoanMasterStaffEntry_Add
                         DirectCast(TXTLonID, TextBox).Text = ArrySess(3).ToString()
                 End Select
             Next
-            If ArrySess.Length > 1 Then
+            If ArrySess.Length > 2 Then
                 Select Case ArrySess(2)
                     Case "C"
                         ToolTxt.Value = ArrySess(2)

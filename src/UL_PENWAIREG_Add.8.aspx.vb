@@ -588,7 +588,7 @@ Partial Public Class UL_PENWAIREG_Add
                         ReDim strOMTagVal1(2)
                         strOMTagVal1 = FnSplit(strOMTagVal(intI), "|")
 
-                        If strOMTagVal1(0) <> "" Then
+                        If strOMTagVal1(0) <> "" AndAlso strOMTagVal1.Length > 1 Then
                             Session(strOMTagVal1(0)) = strOMTagVal1(1)
                         End If
                     End If
@@ -664,7 +664,7 @@ Partial Public Class UL_PENWAIREG_Add
                         CType(TXTSI_No, TextBox).Text = Strtemp2(3).ToString
                 End Select
             Next
-            If Strtemp2.Length > 1 Then
+            If Strtemp2.Length > 2 Then
                 Select Case Strtemp2(2)
                     Case "C"
                         ToolTxt.Value = Strtemp2(2)

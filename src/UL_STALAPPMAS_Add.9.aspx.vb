@@ -590,7 +590,7 @@ Partial Public Class UL_STALAPPMAS_Add
                     If StrArrSessVarValues(i) <> "" Then
                         Dim StrArrTemp(2) As String
                         StrArrTemp = FnSplit(StrArrSessVarValues(i), "|")
-                        If StrArrTemp(0) <> "" Then
+                        If StrArrTemp(0) <> "" AndAlso StrArrTemp.Length > 1 Then
                             Session(StrArrTemp(0)) = StrArrTemp(1)
                         End If
                     End If
@@ -652,7 +652,7 @@ Partial Public Class UL_STALAPPMAS_Add
                         CType(TXTSI_No, TextBox).Text = Strtemp2(3).ToString
                 End Select
             Next
-            If Strtemp2.Length > 1 Then
+            If Strtemp2.Length > 2 Then
                 Select Case Strtemp2(2)
                     Case "C"
                         ToolTxt.Value = Strtemp2(2)
