@@ -6,7 +6,7 @@ Imports System.Xml.Linq
 Imports Xunit
 Imports WELNONOFRW.FRW.TTXMLMessage
 
-' Issue 10: the account transaction web services, called over HTTP as their AJAX callers do; each
+' The account transaction web services, called over HTTP as their AJAX callers do; each
 ' test runs against both services.
 Public Class AcctTransactionTests
     Private Shared ReadOnly Services() As String = {"OM_AcctTransaction1.asmx", "OM_AcctTransaction_TDS.asmx"}

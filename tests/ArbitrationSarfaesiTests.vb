@@ -2,7 +2,7 @@ Option Strict Off
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' Issue 7: the Arbitration and SARFAESI registers, their entry grids, lists and the address dialog.
+' The Arbitration and SARFAESI registers, their entry grids, lists and the address dialog.
 Public Class ArbitrationSarfaesiTests
     Private Shared ReadOnly Run As String = (DateTime.Now.Ticks Mod 10000000000L).ToString
     Private Const Addr As String = "<NewDataSet><Address><Line1>4 Lake Rd</Line1><City>Pune</City></Address></NewDataSet>"
@@ -115,7 +115,7 @@ Public Class ArbitrationSarfaesiTests
     End Sub
 End Class
 
-' The rest of the life cycle that issues 7-9 ask of a register, walked as a person does (also used by
+' The rest of the life cycle of a register, walked as a person does (also used by
 ' FileReviewTests and LoanRegistersTests): the checker approves and rejects, Modify brings the record
 ' back, History shows the old version and is audited, View is read-only, Print and GetIt find it, a Delete is approved,
 ' a draft comes back by Get draft. keys: the key fields, the last named TXT + the table's key column;

@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 Imports System.Web
 Imports Xunit
 
-' Issue 5: the BDP sanction, rephasement and staff loan application registers and their View pages.
+' The BDP sanction, rephasement and staff loan application registers and their View pages.
 Public Class BdpRephaseStaffLoanTests
     Private Shared ReadOnly Run As String = (DateTime.Now.Ticks Mod 10000000000L).ToString
 

@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 Imports System.Web
 Imports Xunit
 
-' Issue 6: the bank guarantee register, its View page and its child menu.
+' The bank guarantee register, its View page and its child menu.
 Public Class BnkGuarntRegTests
     Private Shared ReadOnly Run As String = "G" & (DateTime.Now.Ticks Mod 10000000000L)
     Private Shared Seq As Integer

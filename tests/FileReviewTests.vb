@@ -1,7 +1,7 @@
 Option Strict Off
 Imports Xunit
 
-' Issue 8: the file review registers above and up to 15 lakhs.
+' The file review registers above and up to 15 lakhs.
 Public Class FileReviewTests
     Private Shared ReadOnly Run As String = (DateTime.Now.Ticks Mod 10000000000L).ToString
 

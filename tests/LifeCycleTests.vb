@@ -2,7 +2,7 @@ Option Strict Off
 Imports System.Text.RegularExpressions
 Imports Xunit
 
-' Issue 3: the maker-checker life cycle on the loan application master, through the site.
+' The maker-checker life cycle on the loan application master, through the site.
 Public Class LifeCycleTests
     Private Shared Run As String = (DateTime.Now.Ticks Mod 1000000000L).ToString
 

@@ -1,7 +1,7 @@
 Option Strict Off
 Imports Xunit
 
-' Issue 9: top scores, loan on security and staff loan master entry registers.
+' Top scores, loan on security and staff loan master entry registers.
 Public Class LoanRegistersTests
     Private Shared ReadOnly Key As String = "K" & (DateTime.Now.Ticks Mod 10000000000L)
     Private Const IntP As String = "<NewDataSet><IntParam><ROI>8.5</ROI><PenalROI>2</PenalROI></IntParam></NewDataSet>"

@@ -1,7 +1,7 @@
 Option Strict Off
 Imports Xunit
 
-' Issue 2: sign-in, the home menu, and the loan application master saving its first record.
+' Sign-in, the home menu, and the loan application master saving its first record.
 Public Class StartTests
     Private Shared ReadOnly Key As String = "S" & (DateTime.Now.Ticks Mod 10000000000L)
 
@@ -48,7 +48,7 @@ Public Class StartTests
         Assert.Equal(0L, Scalar("SELECT COUNT(*) FROM CRT_tLoanAPPMaster WHERE Customer_ID = @p0", "E" & Key))
     End Sub
 
-    ' Issue 13: Sign out from a register ends the session; a register reopened from the home menu after View starts idle.
+    ' Sign out from a register ends the session; a register reopened from the home menu after View starts idle.
     <Fact>
     Public Sub SignOutFromRegister_HomeMenuAndRegisterSendToSignIn()
         Dim Reg As New Register("maker1", "maker1", "UL_LoanAppMaster_Add.aspx")

@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 Imports System.Web
 Imports Xunit
 
-' Issue 4: the penalty waiver register and the SARFAESI permission register, through the site.
+' The penalty waiver register and the SARFAESI permission register, through the site.
 Public Class WaiverPermissionTests
     Private Shared Run As String = (DateTime.Now.Ticks Mod 1000000000L).ToString
     Private Const PWR As String = "UL_PENWAIREG_Add.aspx"

@@ -209,7 +209,7 @@ window.addEventListener('load', function () {
     }
 });
 
-/* ==== Entry grids and the modal dialog (issues 7 and 8) ================ */
+/* ==== Entry grids and the modal dialog ================ */
 
 /* ---- entry grids (AdvanceGrid.EntryGrid) ---------------------------- */
 // A grid is <table class="grid" data-cols="name:Caption,..." data-tot="..."> whose rows are kept

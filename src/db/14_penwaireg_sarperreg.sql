@@ -1,4 +1,4 @@
--- Penalty waiver register and SARFAESI permission register (issue 4): tables, menus, screens, captions.
+-- Penalty waiver register and SARFAESI permission register: tables, menus, screens, captions.
 CREATE TABLE IF NOT EXISTS CRT_tPenWaiReg (
   HDU_PK_ID serial PRIMARY KEY, RecStatus text NOT NULL, OprtnTag text NOT NULL,
   MakerId text, MakerDate text, CheckerId text, CheckerDate text,

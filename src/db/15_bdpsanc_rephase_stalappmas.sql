@@ -1,4 +1,4 @@
--- Issue 5: the BDP sanction, rephasement and staff loan application registers (OM_Base row layout).
+-- The BDP sanction, rephasement and staff loan application registers (OM_Base row layout).
 CREATE TABLE IF NOT EXISTS CRT_tBDPSanction (
   HDU_PK_ID serial PRIMARY KEY, RecStatus text NOT NULL, OprtnTag text NOT NULL,
   MakerId text, MakerDate text, CheckerId text, CheckerDate text,

@@ -1,4 +1,4 @@
--- Bank guarantee register (issue 6): its table, menu with child screens, rights, screen, captions, status list.
+-- Bank guarantee register: its table, menu with child screens, rights, screen, captions, status list.
 CREATE TABLE IF NOT EXISTS INT_tBnkGuarntReg (
   HDU_PK_ID serial PRIMARY KEY, RecStatus text NOT NULL, OprtnTag text NOT NULL,
   MakerId text, MakerDate text, CheckerId text, CheckerDate text,

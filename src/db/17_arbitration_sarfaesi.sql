@@ -1,4 +1,4 @@
--- Issue 7: the Arbitration and SARFAESI registers. Each grid's rows are child rows of a version (OM_GridRegister).
+-- The Arbitration and SARFAESI registers. Each grid's rows are child rows of a version (OM_GridRegister).
 CREATE TABLE IF NOT EXISTS CRT_tArbitration (
   HDU_PK_ID serial PRIMARY KEY, RecStatus text NOT NULL, OprtnTag text NOT NULL,
   MakerId text, MakerDate text, CheckerId text, CheckerDate text,

@@ -1,4 +1,4 @@
--- Issue 8: the file review registers (above and up to 15 lakhs). Grid rows are child rows of a version (OM_GridRegister).
+-- The file review registers (above and up to 15 lakhs). Grid rows are child rows of a version (OM_GridRegister).
 CREATE TABLE IF NOT EXISTS CRT_tFileReviewAbove15lakhs (
   HDU_PK_ID serial PRIMARY KEY, RecStatus text NOT NULL, OprtnTag text NOT NULL,
   MakerId text, MakerDate text, CheckerId text, CheckerDate text,

@@ -1,4 +1,4 @@
--- Issue 9: top scores, loan on security and staff loan master entry registers.
+-- Top scores, loan on security and staff loan master entry registers.
 CREATE TABLE IF NOT EXISTS CRT_tTopScores (
   HDU_PK_ID serial PRIMARY KEY, RecStatus text NOT NULL, OprtnTag text NOT NULL,
   MakerId text, MakerDate text, CheckerId text, CheckerDate text,
