@@ -226,7 +226,7 @@ Partial Public Class UL_BnkGuarntReg_Add
 
 
             Dim RootScript As String
-            Dim BtnYesSetting, BtnNoSetting, BtnOkSetting As String
+            Dim BtnTypeSetting, BtnFocusSetting, BtnEventSetting As String
             Dim msg1 As String
             Dim xml As XmlDocument
             Dim Root As XmlNode
@@ -236,7 +236,7 @@ Partial Public Class UL_BnkGuarntReg_Add
 
             '--If Button Type & Default Focus & Default Action is Implemeted
             If Root.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(xml, BtnYesSetting, BtnNoSetting, BtnOkSetting)
+                FnMsgBoxSettings(xml, BtnTypeSetting, BtnFocusSetting, BtnEventSetting)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
@@ -249,9 +249,9 @@ Partial Public Class UL_BnkGuarntReg_Add
                         '-- H = History
                         '-- G = Get Draft
                         '-- U = Get Unauthorised
-                        BtnYesSetting = "ok"
-                        BtnNoSetting = "ok"
-                        BtnOkSetting = "ok"
+                        BtnTypeSetting = "ok"
+                        BtnFocusSetting = "ok"
+                        BtnEventSetting = "ok"
                     Case "C", "A", "E"
                         '-- C = Close
                         '-- A = Authorise
@@ -259,25 +259,25 @@ Partial Public Class UL_BnkGuarntReg_Add
                         '--If any BR Exceptions to be asked before authorization
                         If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            BtnYesSetting = "yesno"
-                            BtnNoSetting = "yes"
-                            BtnOkSetting = "no"
+                            BtnTypeSetting = "yesno"
+                            BtnFocusSetting = "yes"
+                            BtnEventSetting = "no"
                         Else
-                            BtnYesSetting = "ok"
-                            BtnNoSetting = "ok"
-                            BtnOkSetting = "ok"
+                            BtnTypeSetting = "ok"
+                            BtnFocusSetting = "ok"
+                            BtnEventSetting = "ok"
                         End If
                     Case "CN"
                         'Child Screen Has New Page To Add (This condition should be bottom-most else part should come at up)
                         If blnHasChildPage = True Then
                             msg1 = objTdll.FNReadResource("P039", strlang, "MSG")
-                            BtnYesSetting = "yesno"
-                            BtnNoSetting = "yes"
-                            BtnOkSetting = "yes"
+                            BtnTypeSetting = "yesno"
+                            BtnFocusSetting = "yes"
+                            BtnEventSetting = "yes"
                         Else
-                            BtnYesSetting = "ok"
-                            BtnNoSetting = "ok"
-                            BtnOkSetting = "ok"
+                            BtnTypeSetting = "ok"
+                            BtnFocusSetting = "ok"
+                            BtnEventSetting = "ok"
                         End If
                 End Select
             End If
@@ -287,7 +287,7 @@ Partial Public Class UL_BnkGuarntReg_Add
                 Exit Function
             End If
 
-            RootScript = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + BtnYesSetting + "', 'Alert',true,'" + BtnNoSetting + "','" + BtnOkSetting + "','" + HttpUtility.JavaScriptStringEncode(msg1) + "');"
+            RootScript = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + BtnTypeSetting + "', 'Alert',true,'" + BtnFocusSetting + "','" + BtnEventSetting + "','" + HttpUtility.JavaScriptStringEncode(msg1) + "');"
 
 
             'For Enabling The Toolbar

@@ -272,7 +272,7 @@ Partial Public Class UL_LoanAppMaster_View
     ''' </summary>
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Dim StrScriptTobeExecuted As String
-        Dim BtnType, DefFocus, DefEvent, MsgText, ScrType As String
+        Dim BtnType, DefEvent, DefFocus, MsgText, ScrType As String
         Try
             'Open message page if there is error message to show and sets the focus
             'Returns the string to call message box and sets that focus in the parent page
@@ -284,27 +284,27 @@ Partial Public Class UL_LoanAppMaster_View
             'If TAG 'MSGBOXSET' available go for specified settings.
             'If not available go for default(each function) settings
             If XmlErrMsg.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XmlMsgDoc, BtnType, DefEvent, DefFocus)
+                FnMsgBoxSettings(XmlMsgDoc, BtnType, DefFocus, DefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        BtnType = "ok" : DefEvent = "ok" : DefFocus = "ok"
+                        BtnType = "ok" : DefFocus = "ok" : DefEvent = "ok"
                     Case "C", "A", "E"
                         ' For create, amend and edit actions, business-rule exceptions become a
                         ' yes/no prompt, with text P038 added after the existing MSGVALUE.
                         If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            BtnType = "yesno" : DefEvent = "yes" : DefFocus = "no"
+                            BtnType = "yesno" : DefFocus = "yes" : DefEvent = "no"
                         Else
-                            BtnType = "ok" : DefEvent = "ok" : DefFocus = "ok"
+                            BtnType = "ok" : DefFocus = "ok" : DefEvent = "ok"
                         End If
 
                     Case "CN" 'After Child new window Closing should show the sub menu screen here    
                         If blnHasChildPage Then
                             MsgText = objTdll.FNReadResource("P039", strlang, "MSG")
-                            BtnType = "yesno" : DefEvent = "yes" : DefFocus = "yes"
+                            BtnType = "yesno" : DefFocus = "yes" : DefEvent = "yes"
                         Else
-                            BtnType = "ok" : DefEvent = "ok" : DefFocus = "ok"
+                            BtnType = "ok" : DefFocus = "ok" : DefEvent = "ok"
                         End If
                 End Select
             End If
@@ -316,7 +316,7 @@ Partial Public Class UL_LoanAppMaster_View
             Else
                 ' MsgText is set only in the "CN" branch with a child page; otherwise an empty
                 ' string is passed here.
-                StrScriptTobeExecuted = "<SCRIPT language='javascript'>FnDispMsg('\" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + BtnType + "', 'Alert',true,'" + DefEvent + "','" + DefFocus + "','" & MsgText & "');"
+                StrScriptTobeExecuted = "<SCRIPT language='javascript'>FnDispMsg('\" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + BtnType + "', 'Alert',true,'" + DefFocus + "','" + DefEvent + "','" & MsgText & "');"
 
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     If ViewState("ScrType") <> Nothing Then

@@ -242,7 +242,7 @@ Partial Public Class UL_LoanOfSecurity_Add
         Dim XDoc As XmlDocument
         Dim xmlNdTmp As XmlNode
         Dim strShwMsg As String, BtnType As String
-        Dim DefFocus As String, DefEvent As String, GridValidate As Boolean
+        Dim DefEvent As String, DefFocus As String, GridValidate As Boolean
         Dim StrScrtype As String
 
         Try
@@ -251,13 +251,13 @@ Partial Public Class UL_LoanOfSecurity_Add
             xmlNdTmp = XDoc.SelectSingleNode("ERRMSG")
 
             If xmlNdTmp.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XDoc, BtnType, DefEvent, DefFocus)
+                FnMsgBoxSettings(XDoc, BtnType, DefFocus, DefEvent)
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
                         BtnType = "ok"
-                        DefEvent = "ok"
                         DefFocus = "ok"
+                        DefEvent = "ok"
                     Case "C", "A", "E"
                         ' For C, A and E, a BRExceptions element adds resource P038 to the
                         ' message and turns the box into yes/no with focus on "no".
@@ -265,24 +265,24 @@ Partial Public Class UL_LoanOfSecurity_Add
                         If GridValidate = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             BtnType = "yesno"
-                            DefEvent = "yes"
-                            DefFocus = "no"
+                            DefFocus = "yes"
+                            DefEvent = "no"
 
                         Else
                             BtnType = "ok"
-                            DefEvent = "ok"
                             DefFocus = "ok"
+                            DefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage = True Then
                             strShwMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             BtnType = "yesno"
-                            DefEvent = "yes"
                             DefFocus = "yes"
+                            DefEvent = "yes"
                         Else
                             BtnType = "ok"
-                            DefEvent = "ok"
                             DefFocus = "ok"
+                            DefEvent = "ok"
                         End If
                 End Select
             End If
@@ -295,7 +295,7 @@ Partial Public Class UL_LoanOfSecurity_Add
             ' Every value is placed inside a single-quoted JavaScript string, so each one is
             ' encoded. strShwMsg holds text only in the "CN" case when the page has a child
             ' page.
-            strShwMsg = "<SCRIPT language='javascript'>FnDispMsg('" + System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + System.Web.HttpUtility.JavaScriptStringEncode(BtnType) + "', 'Alert',true,'" + System.Web.HttpUtility.JavaScriptStringEncode(DefEvent) + "','" + System.Web.HttpUtility.JavaScriptStringEncode(DefFocus) + "','" + System.Web.HttpUtility.JavaScriptStringEncode(strShwMsg) + "');"
+            strShwMsg = "<SCRIPT language='javascript'>FnDispMsg('" + System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + System.Web.HttpUtility.JavaScriptStringEncode(BtnType) + "', 'Alert',true,'" + System.Web.HttpUtility.JavaScriptStringEncode(DefFocus) + "','" + System.Web.HttpUtility.JavaScriptStringEncode(DefEvent) + "','" + System.Web.HttpUtility.JavaScriptStringEncode(strShwMsg) + "');"
 
             ' When there is no stored ScrType, the screen type falls back to "Y" if the page
             ' has a child page and to "N" otherwise.

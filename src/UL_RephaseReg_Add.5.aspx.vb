@@ -254,7 +254,7 @@ Partial Public Class UL_RephaseReg_Add
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Try
             Dim StrRtnXML As String
-            Dim StrYesEvt As String, StrNoEvt As String, StrOkEvt As String, StrTempMsg As String, StrBtnTyp As String
+            Dim StrDefEvent As String, StrDefFocus As String, StrTempMsg As String, StrBtnTyp As String
 
             Dim ErrDoc As XmlDocument
             Dim ErrNode As XmlNode
@@ -265,24 +265,24 @@ Partial Public Class UL_RephaseReg_Add
             ErrNode = ErrDoc.SelectSingleNode("ERRMSG")
 
             If ErrNode.SelectNodes("MSGBOXSET").Count > 0 Then 'if customized message box exist
-                FnMsgBoxSettings(ErrDoc, StrBtnTyp, StrNoEvt, StrYesEvt) ' customized buttons, events ..
+                FnMsgBoxSettings(ErrDoc, StrBtnTyp, StrDefFocus, StrDefEvent) ' customized buttons, events ..
             Else
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        StrBtnTyp = "ok" : StrNoEvt = "ok" : StrYesEvt = "ok"
+                        StrBtnTyp = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
                     Case "C", "A", "E"
                         If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            StrBtnTyp = "yesno" : StrNoEvt = "yes" : StrYesEvt = "no"
+                            StrBtnTyp = "yesno" : StrDefFocus = "yes" : StrDefEvent = "no"
                         Else
-                            StrBtnTyp = "ok" : StrNoEvt = "ok" : StrYesEvt = "ok"
+                            StrBtnTyp = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage Then
                             StrTempMsg = objTdll.FNReadResource("P039", strlang, "MSG")
-                            StrBtnTyp = "yesno" : StrNoEvt = "yes" : StrYesEvt = "yes"
+                            StrBtnTyp = "yesno" : StrDefFocus = "yes" : StrDefEvent = "yes"
                         Else
-                            StrBtnTyp = "ok" : StrNoEvt = "ok" : StrYesEvt = "ok"
+                            StrBtnTyp = "ok" : StrDefFocus = "ok" : StrDefEvent = "ok"
                         End If
                 End Select
             End If
@@ -291,7 +291,7 @@ Partial Public Class UL_RephaseReg_Add
 
 
             Dim StrScript As String
-            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnTyp & "', 'Alert',true,'" & StrNoEvt & "','" & StrYesEvt & "','" & HttpUtility.JavaScriptStringEncode(StrTempMsg) & "');" '"ok" to get default event from custmized messagebox 
+            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnTyp & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & HttpUtility.JavaScriptStringEncode(StrTempMsg) & "');" '"ok" to get default event from custmized messagebox 
             If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
 
                 Dim StrTempMnuScrTyp As String

@@ -218,16 +218,15 @@ Partial Public Class UL_SARPERREG_Add
             XDoc.XmlResolver = Nothing
             XDoc.LoadXml(StrRtnErrMsg)
             Dim ErrNode, ChildNode As XmlNode
-            Dim DefFocus As String
-            Dim DefButton As String
             Dim DefEvent As String
+            Dim DefFocus As String
             Dim BtnStr As String
             ErrNode = XDoc.SelectSingleNode("ERRMSG")
             Dim NodeCnt As Integer
             'Code to set the Buttons Properites dynamically
             NodeCnt = ErrNode.SelectNodes("MSGBOXSET").Count
             If NodeCnt > 0 Then
-                FnMsgBoxSettings(XDoc, BtnStr, DefButton, DefFocus)
+                FnMsgBoxSettings(XDoc, BtnStr, DefFocus, DefEvent)
             Else
                 'Set the properties according to Action
                 'Generally Follow the following Formtat for Setting
@@ -236,31 +235,31 @@ Partial Public Class UL_SARPERREG_Add
                 Select Case Action
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
                         BtnStr = "ok"
-                        DefButton = "ok"
                         DefFocus = "ok"
+                        DefEvent = "ok"
 
                     Case "C", "A", "E"
                         NodeCnt = FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions"))
                         If NodeCnt = True Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
                             BtnStr = "yesno"
-                            DefButton = "yes"
-                            DefFocus = "no"
+                            DefFocus = "yes"
+                            DefEvent = "no"
                         Else
                             BtnStr = "ok"
-                            DefButton = "ok"
                             DefFocus = "ok"
+                            DefEvent = "ok"
                         End If
                     Case "CN"
                         If blnHasChildPage Then
                             ErrMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             BtnStr = "yesno"
-                            DefButton = "yes"
                             DefFocus = "yes"
+                            DefEvent = "yes"
                         Else
                             BtnStr = "ok"
-                            DefButton = "ok"
                             DefFocus = "ok"
+                            DefEvent = "ok"
                         End If
 
                 End Select
@@ -273,8 +272,8 @@ Partial Public Class UL_SARPERREG_Add
                 'Build the XML String to call the function
                 Dim XMLValue As String
                 XMLValue = "<SCRIPT language='javascript'>FnDispMsg('\" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & _
-                                     "','','','" & BtnStr & "', '" & "Alert" & "',true,'" & DefButton & _
-                                     "','" & DefFocus & "','" & ErrMsg & "');"
+                                     "','','','" & BtnStr & "', '" & "Alert" & "',true,'" & DefFocus & _
+                                     "','" & DefEvent & "','" & ErrMsg & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     Dim ScrTypeVal As String
                     If Me.ViewState("ScrType") <> Nothing Then
