@@ -117,11 +117,11 @@ Partial Class UL_LoanMasterStaffEntry_Add
 
     Private Overloads Sub ProcBtnUp()
         Dim dsMenu As DataSet
-        Dim blnPrevpage As String
-        Dim blnMnuType As String
+        Dim StrLinkUrl As String
+        Dim StrMnuType As String
         Dim StrScript As String
         Dim MenuPgQryStr As String
-        Dim blnAcrValue As String
+        Dim StrHdnTemp As String
 
         Try
             dsMenu = New DataSet
@@ -129,20 +129,20 @@ Partial Class UL_LoanMasterStaffEntry_Add
 
             If dsMenu.Tables.Count > 0 AndAlso dsMenu.Tables(0).Rows.Count > 0 Then
                 With dsMenu.Tables(0).Rows(0)
-                    blnAcrValue = HdnPageQryStrVal.Value
+                    StrHdnTemp = HdnPageQryStrVal.Value
                     HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId"), "String").Trim + "|"
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim + "|"
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim + "|"
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
 
-                    blnPrevpage = FnChkDBNull(.Item("link"), "String").Trim
-                    blnMnuType = FnChkDBNull(.Item("MnuType"), "String").Trim
-                    If blnMnuType = "M" Then
-                        MenuPgQryStr = blnPrevpage
+                    StrLinkUrl = FnChkDBNull(.Item("link"), "String").Trim
+                    StrMnuType = FnChkDBNull(.Item("MnuType"), "String").Trim
+                    If StrMnuType = "M" Then
+                        MenuPgQryStr = StrLinkUrl
                     Else
-                        MenuPgQryStr = blnPrevpage & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                        MenuPgQryStr = StrLinkUrl & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                     End If
-                    HdnPageQryStrVal.Value = blnAcrValue
+                    HdnPageQryStrVal.Value = StrHdnTemp
 
                 End With
                 StrScript = "<SCRIPT language='javascript'>FnLinkUp('" & MenuPgQryStr & "')</SCRIPT>"
@@ -157,11 +157,11 @@ Partial Class UL_LoanMasterStaffEntry_Add
 
     Private Sub ProcBtnClose()
         Dim dsMenu As DataSet
-        Dim blnPrevpage As String
-        Dim blnMnuType As String
+        Dim StrLinkUrl As String
+        Dim StrMnuType As String
         Dim StrScript As String
         Dim MenuPgQryStr As String
-        Dim blnAcrValue As String
+        Dim StrHdnTemp As String
 
         Try
             dsMenu = New DataSet
@@ -169,20 +169,20 @@ Partial Class UL_LoanMasterStaffEntry_Add
 
             If dsMenu.Tables.Count > 0 AndAlso dsMenu.Tables(0).Rows.Count > 0 Then
                 With dsMenu.Tables(0).Rows(0)
-                    blnAcrValue = HdnPageQryStrVal.Value
+                    StrHdnTemp = HdnPageQryStrVal.Value
                     HdnPageQryStrVal.Value = FnChkDBNull(.Item("MId"), "String").Trim + "|"
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("ScrId"), "String").Trim + "|"
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("MenuPath"), "String").Trim + "|"
                     HdnPageQryStrVal.Value += FnChkDBNull(.Item("AccessRights"), "String").Trim
 
-                    blnPrevpage = FnChkDBNull(.Item("link"), "String").Trim
-                    blnMnuType = FnChkDBNull(.Item("MnuType"), "String").Trim
-                    If blnMnuType = "M" Then
-                        MenuPgQryStr = blnPrevpage
+                    StrLinkUrl = FnChkDBNull(.Item("link"), "String").Trim
+                    StrMnuType = FnChkDBNull(.Item("MnuType"), "String").Trim
+                    If StrMnuType = "M" Then
+                        MenuPgQryStr = StrLinkUrl
                     Else
-                        MenuPgQryStr = blnPrevpage & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
+                        MenuPgQryStr = StrLinkUrl & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                     End If
-                    HdnPageQryStrVal.Value = blnAcrValue
+                    HdnPageQryStrVal.Value = StrHdnTemp
 
                 End With
                 StrScript = "<SCRIPT language='javascript'>FnLinkUp('" & MenuPgQryStr & "')</SCRIPT>"
