@@ -281,7 +281,7 @@ Partial Public Class UL_BnkGuarntReg_Add
     End Sub
     Private Sub ProcBtnUp()
         Dim ds As DataSet
-        Dim StrRowData As DataRow
+        Dim DrMenu As DataRow
         Dim Strlink As String
         Dim strMenuPath As String
         Dim Strmnutype As String
@@ -292,21 +292,21 @@ Partial Public Class UL_BnkGuarntReg_Add
             ds = New DataSet
             ds = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
-                StrRowData = ds.Tables(0).Rows(0)
+                DrMenu = ds.Tables(0).Rows(0)
                 PrvMnuID = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(StrRowData("MId"), "String").Trim + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("ScrId"), "String").Trim + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("MenuPath"), "String").Trim + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("AccessRights"), "String").Trim
-                Strlink = FnChkDBNull(StrRowData("link"), "String").Trim
-                Strmnutype = FnChkDBNull(StrRowData("MnuType"), "String").Trim
+                HdnPageQryStrVal.Value = FnChkDBNull(DrMenu("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("AccessRights"), "String").Trim
+                Strlink = FnChkDBNull(DrMenu("link"), "String").Trim
+                Strmnutype = FnChkDBNull(DrMenu("MnuType"), "String").Trim
                 If Strmnutype = "M" Then
                     strMenuPath = Strlink
                 Else
                     strMenuPath = Strlink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = PrvMnuID
-                StrRowData = Nothing
+                DrMenu = Nothing
                 strScript = "<SCRIPT language='javascript'>FnLinkUp('" & HttpUtility.JavaScriptStringEncode(strMenuPath) & "')</SCRIPT>"
                 RegisterStartupScript("UpMenu", strScript)
             End If
@@ -316,7 +316,7 @@ Partial Public Class UL_BnkGuarntReg_Add
     End Sub
     Private Sub ProcBtnClose()
         Dim ds As DataSet
-        Dim StrRowData As DataRow
+        Dim DrMenu As DataRow
         Dim Strlink As String
         Dim strMenuPath As String
         Dim Strmnutype As String
@@ -326,21 +326,21 @@ Partial Public Class UL_BnkGuarntReg_Add
             ds = New DataSet
             ds = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session("evUsrId") + Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), Session("evUsrId"), Session("evJobRole"))
             If ds.Tables.Count > 0 AndAlso ds.Tables(0).Rows.Count > 0 Then
-                StrRowData = ds.Tables(0).Rows(0)
+                DrMenu = ds.Tables(0).Rows(0)
                 PrvMnuID = HdnPageQryStrVal.Value
-                HdnPageQryStrVal.Value = FnChkDBNull(StrRowData("MId"), "String").Trim + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("ScrId"), "String").Trim + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("MenuPath"), "String").Trim + "|"
-                HdnPageQryStrVal.Value += FnChkDBNull(StrRowData("AccessRights"), "String").Trim
-                Strlink = FnChkDBNull(StrRowData("link"), "String").Trim
-                Strmnutype = FnChkDBNull(StrRowData("MnuType"), "String").Trim
+                HdnPageQryStrVal.Value = FnChkDBNull(DrMenu("MId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("ScrId"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("MenuPath"), "String").Trim + "|"
+                HdnPageQryStrVal.Value += FnChkDBNull(DrMenu("AccessRights"), "String").Trim
+                Strlink = FnChkDBNull(DrMenu("link"), "String").Trim
+                Strmnutype = FnChkDBNull(DrMenu("MnuType"), "String").Trim
                 If Strmnutype = "M" Then
                     strMenuPath = Strlink
                 Else
                     strMenuPath = Strlink & "?ACR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 4) & "&MID=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 1) & "&SCR=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) & "&MPT=" & FnRetPageHdnVal(HdnPageQryStrVal.Value, 3)
                 End If
                 HdnPageQryStrVal.Value = PrvMnuID
-                StrRowData = Nothing
+                DrMenu = Nothing
                 strScript = "<SCRIPT language='javascript'>FnLinkUp('" & HttpUtility.JavaScriptStringEncode(strMenuPath) & "')</SCRIPT>"
                 RegisterStartupScript("CloseMenu", strScript)
             End If

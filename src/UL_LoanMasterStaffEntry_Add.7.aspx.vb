@@ -229,13 +229,13 @@ Partial Public Class UL_LoanMasterStaffEntry_Add
     Private Function FnIsMsgTypeExist(ByVal StrXML As String, ByVal MsgType As String) As Boolean
         Dim objXNode As XmlNode
         Dim objXDoc As New XmlDocument
-        Dim blnRes As Integer
+        Dim IntNodeCnt As Integer
         Dim ChildNode As XmlNode
         Try
             objXDoc.LoadXml(StrXML)
             objXNode = objXDoc.SelectSingleNode("ERRMSG")
-            blnRes = objXNode.SelectNodes(MsgType).Count
-            If blnRes > 0 Then Return True
+            IntNodeCnt = objXNode.SelectNodes(MsgType).Count
+            If IntNodeCnt > 0 Then Return True
         Catch
             Throw
         End Try
