@@ -15,27 +15,27 @@ Partial Public Class UL_BnkGuarntReg_Add : Inherits System.Web.UI.Page
             End If
 
             With dsFlds.Tables("INT_tBnkGuarntReg").Rows(0)
-                .Item("DBrID") = CStr("")
-                .Item("BrID") = CStr("")
-                .Item("PrdID") = CStr("")
-                .Item("AcctID") = CStr("")
-                .Item("DCusID") = CStr("")
-                .Item("CusID") = CStr("")
-                .Item("BnkGuarntName") = CStr("")
-                .Item("BeneficiaryName") = CStr("")
+                .Item("DBrID") = ""
+                .Item("BrID") = ""
+                .Item("PrdID") = ""
+                .Item("AcctID") = ""
+                .Item("DCusID") = ""
+                .Item("CusID") = ""
+                .Item("BnkGuarntName") = ""
+                .Item("BeneficiaryName") = ""
                 .Item("AmtofGuarnt") = CInt(0)
-                .Item("DOIofGuarnt") = CStr("")
+                .Item("DOIofGuarnt") = ""
                 .Item("PeriodofGuarnt") = CInt(0)
-                .Item("DueDateOfGuarnt") = CStr("")
+                .Item("DueDateOfGuarnt") = ""
                 .Item("AmtofGuarntFeePaid") = CInt(0)
                 .Item("CashMargin") = CInt(0)
-                .Item("CollateralSecurity") = CStr("")
-                .Item("Documents") = CStr("")
-                .Item("ReqReceivedfrmcustDate") = CStr("")
-                .Item("CollectingbackGuarntdeedDate") = CStr("")
-                .Item("issueofletterofGuarntReview") = CStr("")
-                .Item("Status") = CStr("")
-                .Item("Remark") = CStr("")
+                .Item("CollateralSecurity") = ""
+                .Item("Documents") = ""
+                .Item("ReqReceivedfrmcustDate") = ""
+                .Item("CollectingbackGuarntdeedDate") = ""
+                .Item("issueofletterofGuarntReview") = ""
+                .Item("Status") = ""
+                .Item("Remark") = ""
             End With
 
             If dsFlds.Tables("TBLCONTROL").Rows.Count <= 0 Then
@@ -44,9 +44,9 @@ Partial Public Class UL_BnkGuarntReg_Add : Inherits System.Web.UI.Page
             End If
 
             With dsFlds.Tables("TBLCONTROL").Rows(0)
-                .Item("OprBrID") = CStr("")
-                .Item("BusnsDt") = CStr("")
-                .Item("IsRenewal") = CStr("")
+                .Item("OprBrID") = ""
+                .Item("BusnsDt") = ""
+                .Item("IsRenewal") = ""
             End With
 
             If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
@@ -55,10 +55,10 @@ Partial Public Class UL_BnkGuarntReg_Add : Inherits System.Web.UI.Page
             End If
 
             With dsFlds.Tables("TBLCONTROLDEF").Rows(0)
-                .Item("HDU_PK_ID") = CStr("")
-                .Item("URL") = CStr("")
-                .Item("DynTlBrChange") = CStr("")
-                .Item("DisableAll") = CStr("")
+                .Item("HDU_PK_ID") = ""
+                .Item("URL") = ""
+                .Item("DynTlBrChange") = ""
+                .Item("DisableAll") = ""
             End With
 
             ' Only a row is ensured here. Its fields are cleared by ProcClearOMTaskDS.

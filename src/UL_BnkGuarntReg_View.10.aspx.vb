@@ -395,35 +395,35 @@ Partial Public Class UL_BnkGuarntReg_View
                 dsFlds.Tables("INT_tBnkGuarntReg").Rows.Add(dr)
             End If
             drTbl = dsFlds.Tables("INT_tBnkGuarntReg").Rows(0)
-            drTbl("DBrID") = CStr("")
-            drTbl("BrID") = CStr("")
-            drTbl("PrdID") = CStr("")
-            drTbl("AcctID") = CStr("")
-            drTbl("DCusID") = CStr("")
-            drTbl("CusID") = CStr("")
-            drTbl("BnkGuarntName") = CStr("")
-            drTbl("BeneficiaryName") = CStr("")
+            drTbl("DBrID") = ""
+            drTbl("BrID") = ""
+            drTbl("PrdID") = ""
+            drTbl("AcctID") = ""
+            drTbl("DCusID") = ""
+            drTbl("CusID") = ""
+            drTbl("BnkGuarntName") = ""
+            drTbl("BeneficiaryName") = ""
             drTbl("AmtofGuarnt") = CInt(0)
-            drTbl("DOIofGuarnt") = CStr("")
+            drTbl("DOIofGuarnt") = ""
             drTbl("PeriodofGuarnt") = CInt(0)
-            drTbl("DueDateOfGuarnt") = CStr("")
+            drTbl("DueDateOfGuarnt") = ""
             drTbl("AmtofGuarntFeePaid") = CInt(0)
             drTbl("CashMargin") = CInt(0)
-            drTbl("CollateralSecurity") = CStr("")
-            drTbl("Documents") = CStr("")
-            drTbl("ReqReceivedfrmcustDate") = CStr("")
-            drTbl("CollectingbackGuarntdeedDate") = CStr("")
-            drTbl("issueofletterofGuarntReview") = CStr("")
-            drTbl("Status") = CStr("")
-            drTbl("Remark") = CStr("")
+            drTbl("CollateralSecurity") = ""
+            drTbl("Documents") = ""
+            drTbl("ReqReceivedfrmcustDate") = ""
+            drTbl("CollectingbackGuarntdeedDate") = ""
+            drTbl("issueofletterofGuarntReview") = ""
+            drTbl("Status") = ""
+            drTbl("Remark") = ""
             drTbl = Nothing
             If dsFlds.Tables("TBLCONTROL").Rows.Count <= 0 Then
                 dr = dsFlds.Tables("TBLCONTROL").NewRow()
                 dsFlds.Tables("TBLCONTROL").Rows.Add(dr)
             End If
             drCtl = dsFlds.Tables("TBLCONTROL").Rows(0)
-            drCtl("OprBrID") = CStr("")
-            drCtl("BusnsDt") = CStr("")
+            drCtl("OprBrID") = ""
+            drCtl("BusnsDt") = ""
             drCtl = Nothing
             If dsFlds.Tables("TBLCONTROLDEF").Rows.Count <= 0 Then
                 drCntlDef = dsFlds.Tables("TBLCONTROLDEF").NewRow()

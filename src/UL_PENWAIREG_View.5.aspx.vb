@@ -360,7 +360,7 @@ Partial Public Class UL_PENWAIREG_View
             Else
                 strMenuItem = FnRetPageHdnVal(HdnPageQryStrVal.Value, 1)
             End If
-            objDs = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + CStr(Format(Now.Date, Global_asax.DateFormat)) + "  " + Now.TimeOfDay.ToString(), StrToolTxt, Session("evUsrId"), strMenuItem, Session("evJobRole"))
+            objDs = ObjOmMgr.FnGetChildMnuDetl(Session("evUsrId") + FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Format(Now.Date, Global_asax.DateFormat) + "  " + Now.TimeOfDay.ToString(), StrToolTxt, Session("evUsrId"), strMenuItem, Session("evJobRole"))
             objDs.DataSetName = "menubars"
 
             If objDs.Tables.Count > 0 Then

@@ -102,7 +102,7 @@ Partial Public Class UL_RephaseReg_Add
         Try
             dsUpMenuDetl = New DataSet
             dsUpMenuDetl = ObjOmMgr.FnGetUpMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session.Item("evUsrId") + _
-                         CType(Now.TimeOfDay.ToString, String), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), _
+                         Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), _
                         Session.Item("evUsrId"), Session.Item("evJobRole"))
             If dsUpMenuDetl.Tables.Count > 0 AndAlso dsUpMenuDetl.Tables(0).Rows.Count > 0 Then
                 dr = (dsUpMenuDetl.Tables(0).Rows(0))
@@ -141,7 +141,7 @@ Partial Public Class UL_RephaseReg_Add
         Try
             dsTopMenuDetl = New DataSet
             dsTopMenuDetl = ObjOmMgr.FnGetTopMenuDetl(FnRetPageHdnVal(HdnPageQryStrVal.Value, 2) + Session.Item("evUsrId") + _
-                         CType(Now.TimeOfDay.ToString, String), FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), _
+                         Now.TimeOfDay.ToString, FnRetPageHdnVal(HdnPageQryStrVal.Value, 1), _
                         Session.Item("evUsrId"), Session.Item("evJobRole"))
 
             If dsTopMenuDetl.Tables.Count > 0 AndAlso dsTopMenuDetl.Tables(0).Rows.Count > 0 Then
