@@ -1,4 +1,0 @@
-Partial Public Class UL_LoanOfSecurity_Add
-    Inherits System.Web.UI.Page
-
-End Class
