@@ -188,7 +188,7 @@ Partial Public Class UL_Arbitration_Add
     End Function
 
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
-        Dim StrDefMsgBtnEvnt, StrDefMsgBtnFcs, StrRtnMsgEvent, StrDefMsgBtnType As String
+        Dim StrDefMsgBtnEvnt, StrDefMsgBtnFcs, StrChildMsg, StrDefMsgBtnType As String
         Try
             'Msgbox button Settings Captured from DB's ErrorLog Table
             Dim XDoc As New System.Xml.XmlDocument
@@ -219,7 +219,7 @@ Partial Public Class UL_Arbitration_Add
                         End If
                     Case "CN"
                         If blnHasChildPage = True Then
-                            StrRtnMsgEvent = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrDefMsgBtnType = "yesno"
                             StrDefMsgBtnFcs = "yes"
                             StrDefMsgBtnEvnt = "yes"
@@ -233,7 +233,7 @@ Partial Public Class UL_Arbitration_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 Call FnRetriveFromDs()
             Else
-                Dim StrScr As String = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrDefMsgBtnType & "', 'Alert',true,'" & StrDefMsgBtnFcs & "','" & StrDefMsgBtnEvnt & "','" & StrRtnMsgEvent & "');"
+                Dim StrScr As String = "<SCRIPT language='javascript'>FnDispMsg('" & System.Web.HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrDefMsgBtnType & "', 'Alert',true,'" & StrDefMsgBtnFcs & "','" & StrDefMsgBtnEvnt & "','" & StrChildMsg & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
                     Dim StrScrType As String
                     If ViewState("ScrType") <> Nothing Then

@@ -227,7 +227,7 @@ Partial Public Class UL_BnkGuarntReg_Add
 
             Dim RootScript As String
             Dim BtnTypeSetting, BtnFocusSetting, BtnEventSetting As String
-            Dim msg1 As String
+            Dim StrChildMsg As String
             Dim xml As XmlDocument
             Dim Root As XmlNode
             xml = New XmlDocument
@@ -270,7 +270,7 @@ Partial Public Class UL_BnkGuarntReg_Add
                     Case "CN"
                         'Child Screen Has New Page To Add (This condition should be bottom-most else part should come at up)
                         If blnHasChildPage = True Then
-                            msg1 = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             BtnTypeSetting = "yesno"
                             BtnFocusSetting = "yes"
                             BtnEventSetting = "yes"
@@ -287,7 +287,7 @@ Partial Public Class UL_BnkGuarntReg_Add
                 Exit Function
             End If
 
-            RootScript = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + BtnTypeSetting + "', 'Alert',true,'" + BtnFocusSetting + "','" + BtnEventSetting + "','" + HttpUtility.JavaScriptStringEncode(msg1) + "');"
+            RootScript = "<SCRIPT language='javascript'>FnDispMsg('" + HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) + "','','','" + BtnTypeSetting + "', 'Alert',true,'" + BtnFocusSetting + "','" + BtnEventSetting + "','" + HttpUtility.JavaScriptStringEncode(StrChildMsg) + "');"
 
 
             'For Enabling The Toolbar

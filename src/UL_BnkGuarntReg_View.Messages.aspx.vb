@@ -272,7 +272,7 @@ Partial Public Class UL_BnkGuarntReg_View
         Dim StrBtnType As String
         Dim StrDefFocus As String
         Dim StrDefEvent As String
-        Dim StrMsgBoxType As String
+        Dim StrChildMsg As String
         Dim blnIsMsgExist As Boolean
         Try
             Dim Xdoc As New XmlDocument
@@ -316,7 +316,7 @@ Partial Public Class UL_BnkGuarntReg_View
 
                         'MSGCONFIRM
                         If blnHasChildPage Then
-                            StrMsgBoxType = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
                             StrDefEvent = "yes"
@@ -333,7 +333,7 @@ Partial Public Class UL_BnkGuarntReg_View
                 FnRetriveFromDs()
                 Exit Function
             Else
-                StrMessage = "<SCRIPT language='javascript'>FnDispMsg('\" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrMsgBoxType & "');"
+                StrMessage = "<SCRIPT language='javascript'>FnDispMsg('\" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrChildMsg & "');"
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     Dim strScrtyp As String
                     ' Screen type precedence: ViewState value first, then "Y" if the screen has a

@@ -241,7 +241,7 @@ Partial Public Class UL_FileReviewupto15lakhs_Add
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         'Parameters are Action(contains Toolbar Action) and AfterTbAction(This is for Validations like Required, future date validations)
         Dim StrScriptToRegister As String
-        Dim hdnBtnType, hdnDefaultEvent, HdnDefaultFocus, StrErrMsg, hdnProceedAction, hdnCanceleAction As String
+        Dim StrBtnType, StrDefEvent, StrDefFocus, StrChildMsg As String
         Dim ScrType As String
         Try
             Dim objXml, objRoot, objNodes As XmlNode
@@ -251,42 +251,42 @@ Partial Public Class UL_FileReviewupto15lakhs_Add
             ' A MSGBOXSET element in the message takes over the button settings. The defaults for
             ' each action below are then not used.
             If objXml.SelectNodes("MSGBOXSET").Count > 0 Then
-                FnMsgBoxSettings(XDoc, hdnBtnType, HdnDefaultFocus, hdnDefaultEvent)
+                FnMsgBoxSettings(XDoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
                 ''set the screen Type of the Custom Screens if the error message is displayed after ToolBar Actions
                 Select Case Action
                     ' Any action not listed in these cases leaves the button type, focus and event
                     ' empty in the script.
                     Case "F", "V", "D", "N", "M", "R", "H", "G", "U", "PB", "Z", "AP", "P"
-                        hdnBtnType = "ok"
-                        HdnDefaultFocus = "ok"
-                        hdnDefaultEvent = "ok"
+                        StrBtnType = "ok"
+                        StrDefFocus = "ok"
+                        StrDefEvent = "ok"
                     Case "C", "A", "E"
                         ' For a business-rule exception, the resource text is added to the message
                         ' and the user is asked yes or no. The default event is "no".
                         If FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("BRExceptions")) Then
                             StrRtnErrMsg = FnSetTagValue(StrRtnErrMsg, "MSGVALUE", objTdll.FNReadResource("P038", strlang, "MSG"))
-                            hdnBtnType = "yesno"
-                            HdnDefaultFocus = "yes"
-                            hdnDefaultEvent = "no"
+                            StrBtnType = "yesno"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "no"
                         Else
-                            hdnBtnType = "ok"
-                            HdnDefaultFocus = "ok"
-                            hdnDefaultEvent = "ok"
+                            StrBtnType = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
 
                     Case "CN"
                         ' Only a page with a child page gets the yes/no prompt and the proceed
                         ' text.
                         If blnHasChildPage Then
-                            hdnProceedAction = objTdll.FNReadResource("P039", strlang, "MSG")
-                            hdnBtnType = "yesno"
-                            HdnDefaultFocus = "yes"
-                            hdnDefaultEvent = "yes"
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrBtnType = "yesno"
+                            StrDefFocus = "yes"
+                            StrDefEvent = "yes"
                         Else
-                            hdnBtnType = "ok"
-                            HdnDefaultFocus = "ok"
-                            hdnDefaultEvent = "ok"
+                            StrBtnType = "ok"
+                            StrDefFocus = "ok"
+                            StrDefEvent = "ok"
                         End If
 
                 End Select
@@ -296,7 +296,7 @@ Partial Public Class UL_FileReviewupto15lakhs_Add
             If Action = "E" And FnGetTagValue(StrRtnErrMsg, "MSGVALUE") = "" Then
                 FnRetriveFromDs()
             Else
-                StrScriptToRegister = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & hdnBtnType & "', 'Alert',true,'" & HdnDefaultFocus & "','" & hdnDefaultEvent & "','" & hdnProceedAction & "');"
+                StrScriptToRegister = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrChildMsg & "');"
                 ' Process is checked before Validations. When a message holds both types, only the
                 ' Process branch runs.
                 If AfterTbAction And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then

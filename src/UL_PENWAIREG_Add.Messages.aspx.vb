@@ -243,7 +243,7 @@ Partial Public Class UL_PENWAIREG_Add
             xDoc.LoadXml(StrRtnErrMsg)
             xNode = xDoc.SelectSingleNode("ERRMSG")
             Dim BtnType, DefFocus, DefEvent As String
-            Dim StrMsgScript As String
+            Dim StrChildMsg As String
             Dim msgScrType As String
             ' A MSGBOXSET block in the message overrides the per-action button defaults below.
             If xNode.SelectNodes("MSGBOXSET").Count > 0 Then
@@ -270,7 +270,7 @@ Partial Public Class UL_PENWAIREG_Add
                         End If
                     Case "CN"
                         If blnHasChildPage = True Then
-                            StrMsgScript = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             BtnType = "yesno"
                             DefFocus = "yes"
                             DefEvent = "yes"
@@ -289,7 +289,7 @@ Partial Public Class UL_PENWAIREG_Add
                 Exit Function
             End If
             Dim StrScript As String
-            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "','" & StrMsgScript & "');"
+            StrScript = "<SCRIPT language='javascript'>FnDispMsg('" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & BtnType & "', 'Alert',true,'" & DefFocus & "','" & DefEvent & "','" & StrChildMsg & "');"
             If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) = True Then
                 ' The screen type comes from ViewState when present. Otherwise it is "Y" with a
                 ' child page and "N" without one.

@@ -249,7 +249,7 @@ Partial Public Class UL_SARFAESI_Add
             Dim strcntrl As String
             Dim StrDefEvent, StrDefFocus As String
             Dim StrBtnType As String
-            Dim strScrtyptooltip As String
+            Dim StrChildMsg As String
             If xmlnode.SelectNodes("MSGBOXSET").Count > 0 Then
                 FnMsgBoxSettings(xmldoc, StrBtnType, StrDefFocus, StrDefEvent)
             Else
@@ -279,7 +279,7 @@ Partial Public Class UL_SARFAESI_Add
                     ' P039 as the tooltip.
                     Case "CN"
                         If blnHasChildPage Then
-                            strScrtyptooltip = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             StrBtnType = "yesno"
                             StrDefFocus = "yes"
                             StrDefEvent = "yes"
@@ -297,7 +297,7 @@ Partial Public Class UL_SARFAESI_Add
                 Exit Function
             Else
 
-                StrCall = "<SCRIPT language='javascript'>FnDispMsg('\" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & strScrtyptooltip & "');"
+                StrCall = "<SCRIPT language='javascript'>FnDispMsg('\" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & "','','','" & StrBtnType & "', 'Alert',true,'" & StrDefFocus & "','" & StrDefEvent & "','" & StrChildMsg & "');"
                 ' After a toolbar action, a Process message hands the screen type to
                 ' FnAfterTBaction. A Validations message restores the previous toolbar action and
                 ' rebuilds the toolbar. The type comes from ViewState, falling back to "Y" or "N"
