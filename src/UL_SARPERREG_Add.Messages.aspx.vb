@@ -212,7 +212,7 @@ Partial Public Class UL_SARPERREG_Add
     End Function
     Private Function FnShowMsgPage(ByVal Action As String, Optional ByVal AfterTbAction As Boolean = False)
         Try
-            Dim ErrMsg As String
+            Dim StrChildMsg As String
             Dim DivStyle As String
             Dim XDoc As New XmlDocument
             XDoc.XmlResolver = Nothing
@@ -252,7 +252,7 @@ Partial Public Class UL_SARPERREG_Add
                         End If
                     Case "CN"
                         If blnHasChildPage Then
-                            ErrMsg = objTdll.FNReadResource("P039", strlang, "MSG")
+                            StrChildMsg = objTdll.FNReadResource("P039", strlang, "MSG")
                             BtnStr = "yesno"
                             DefFocus = "yes"
                             DefEvent = "yes"
@@ -273,7 +273,7 @@ Partial Public Class UL_SARPERREG_Add
                 Dim XMLValue As String
                 XMLValue = "<SCRIPT language='javascript'>FnDispMsg('\" & HttpUtility.JavaScriptStringEncode(StrRtnErrMsg) & _
                                      "','','','" & BtnStr & "', '" & "Alert" & "',true,'" & DefFocus & _
-                                     "','" & DefEvent & "','" & ErrMsg & "');"
+                                     "','" & DefEvent & "','" & StrChildMsg & "');"
                 If AfterTbAction = True And FnIsMsgTypeExist(UCase(StrRtnErrMsg), UCase("Process")) Then
                     Dim ScrTypeVal As String
                     If Me.ViewState("ScrType") <> Nothing Then
