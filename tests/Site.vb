@@ -16,7 +16,7 @@ Public Module Site
     Public Function Env() As Dictionary(Of String, String)
         If _env IsNot Nothing Then Return _env
         Dim d As New Dictionary(Of String, String) From {{"PORT", "8085"}, {"PGPORT", "5432"}}
-        Dim dir As DirectoryInfo = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Dim dir As DirectoryInfo = New FileInfo(GetType(Browser).Assembly.Location).Directory
         While dir IsNot Nothing AndAlso Not File.Exists(Path.Combine(dir.FullName, "site.env"))
             dir = dir.Parent
         End While
